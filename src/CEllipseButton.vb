@@ -9,7 +9,6 @@ Public Class CEllipseButton
     Declare Auto Function SetWindowRgn Lib "User32" (ByVal hWnd As IntPtr, ByVal hRgn As IntPtr, ByVal bRedraw As Integer) As Integer
 
     Declare Auto Function GetWindowLong Lib "User32" (ByVal hWnd As IntPtr, ByVal nIndex As Integer) As Integer
-    Declare Auto Function GetFocus Lib "User32" () As IntPtr
 
     Public Sub New()
         MyBase.New()

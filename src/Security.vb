@@ -76,7 +76,7 @@ Module Security
             Exit Function
         End If
 
-        Randomize(Timer)
+        Randomize(DateAndTime.Timer)
         aKeyA = CByte(r.Next(1, 255))
         sKeyA = HexOf(aKeyA)
 
