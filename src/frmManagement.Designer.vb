@@ -636,6 +636,8 @@ Partial Class frmManagement
         Me.TabPage1.AutoScrollMinSize = CType(resources.GetObject("TabPage1.AutoScrollMinSize"), System.Drawing.Size)
         Me.TabPage1.BackgroundImage = CType(resources.GetObject("TabPage1.BackgroundImage"), System.Drawing.Image)
         Me.TabPage1.Controls.Add(Me.Panel3)
+        Me.Panel3.Controls.Add(Me.lblConnectionString)
+        Me.Panel3.Controls.Add(Me.lnkReset)
         Me.TabPage1.Controls.Add(Me.pnlRunScript)
         Me.TabPage1.Dock = CType(resources.GetObject("TabPage1.Dock"), System.Windows.Forms.DockStyle)
         Me.TabPage1.Enabled = CType(resources.GetObject("TabPage1.Enabled"), Boolean)

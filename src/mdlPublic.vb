@@ -62,6 +62,7 @@ Module mdlPublic
             Case Else
                 Dim f As New frmManagement
                 f.pUserID = aUserID
+                f.CmbSelectedvalue = f.pCompanyID
                 Return f
         End Select
     End Function
