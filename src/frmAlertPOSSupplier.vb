@@ -250,6 +250,7 @@ Public Class frmAlertPOSSupplier
         Next
 
         AlertsTableStyle.SelectionBackColor = Color.WhiteSmoke
+        grdAlerts.TableStyles.Remove(dgTableStyleCustomers)
         grdAlerts.TableStyles.Add(AlertsTableStyle)
         grdAlerts.ResumeLayout(True)
 
@@ -418,6 +419,7 @@ Public Class frmAlertPOSSupplier
         Next
 
         AlertsTableStyle.SelectionBackColor = Color.WhiteSmoke
+        grdSupplier.TableStyles.Remove(dgTableStyleCustomers)
         grdSupplier.TableStyles.Add(AlertsTableStyle)
         grdSupplier.ResumeLayout(True)
 
@@ -674,6 +676,7 @@ Public Class frmAlertPOSSupplier
         Next
 
         AlertsTableStyle.SelectionBackColor = Color.WhiteSmoke
+        grdAlertDetails.TableStyles.Remove(dgTableStyleCustomers)
         grdAlertDetails.TableStyles.Add(AlertsTableStyle)
         grdAlertDetails.ResumeLayout(True)
 

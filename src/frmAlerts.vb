@@ -285,6 +285,7 @@ Public Class frmAlerts
 
             MasterGridTableStyle.SelectionBackColor = Color.WhiteSmoke
 
+            .TableStyles.Remove(MasterGridTableStyle1)
             .TableStyles.Add(MasterGridTableStyle)
             .ResumeLayout(True)
 

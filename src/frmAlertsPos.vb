@@ -334,6 +334,7 @@ Public Class frmAlertsPos
         Next
         ' This overrides the SelectionBackColor set earlier in the style.
         TableStyle1.SelectionBackColor = Color.WhiteSmoke
+        grdAlerts.TableStyles.Remove(TableStyle)
         grdAlerts.TableStyles.Add(TableStyle1)
         grdAlerts.ResumeLayout(True)
     End Sub
