@@ -548,7 +548,20 @@ Public Class frmManagement
 
 
     Private Sub btnDisplayZipFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDisplayZipFiles.Click
-
+        If CDec(lstSystemFile.SelectedValue) = 0 Then
+            Return
+        End If
+        Dim dv As DataView = cn.NewDataView("SELECT ZipFile FROM ___uSystemFile WHERE SystemFileSN = @SystemFileSN", CInt(lstSystemFile.SelectedValue))
+        If dv Is Nothing OrElse dv.Count = 0 OrElse IsDBNull(dv(0)("ZipFile")) Then
+            Return
+        End If
+        Dim sNames As String = ""
+        Using aZip As New ICSharpCode.SharpZipLib.Zip.ZipFile(New System.IO.MemoryStream(CType(dv(0)("ZipFile"), Byte())))
+            For Each aEntry As ICSharpCode.SharpZipLib.Zip.ZipEntry In aZip
+                sNames &= aEntry.Name & vbCrLf
+            Next
+        End Using
+        MsgBox(sNames, MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, txtVersion.Text)
     End Sub
 
     Private Sub lnkReset_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkReset.LinkClicked
@@ -577,7 +590,7 @@ Public Class frmManagement
         Try
             ' Process.Start returns once osql is launched, so the script's outcome is not checked
             ' here.
-            Dim DS As System.Diagnostics.ProcessStartInfo = New System.Diagnostics.ProcessStartInfo("osql.exe ", "-S " & QuoteArgument(txtserver.Text) & " -U " & QuoteArgument(txtUserName.Text) & " -P " & QuoteArgument(txtPassword.Text) & " -d " & QuoteArgument(txtDatabaseName.Text) & " -i   " & QuoteArgument(txtScript.Text) & "  ")
+            Dim DS As System.Diagnostics.ProcessStartInfo = New System.Diagnostics.ProcessStartInfo("osql.exe", "-S " & QuoteArgument(txtserver.Text) & " -U " & QuoteArgument(txtUserName.Text) & " -P " & QuoteArgument(txtPassword.Text) & " -d " & QuoteArgument(txtDatabaseName.Text) & " -i   " & QuoteArgument(txtScript.Text) & "  ")
             System.Diagnostics.Process.Start(DS)
 
         Catch ex As Exception
