@@ -462,8 +462,8 @@ Partial Class frmcumulative
         '
         'CnCumulative
         '
-        Me.CnCumulative.ConnectionString = "workstation id=REPORTPC;packet size=4096;user id=reportuser;data source=""1" & _
-            "92.168.1.201"";persist security info=True;initial catalog=SALEMIS;password=<password>"
+        Me.CnCumulative.ConnectionString = "workstation id=REPORTPC;packet size=4096;user id=reportuser;data source=""" & _
+            New CProfile(AppPath & "PAP.INI", "CumulativeServerInfo").Item("SaleMIS", "192.168.1.201") & """;persist security info=True;initial catalog=SALEMIS;password=<password>"
         '
         'SqlSelectCommand1
         '

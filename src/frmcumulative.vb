@@ -282,10 +282,10 @@ Public Class frmcumulative
             ' because Fill and the load routine close it after each use.
             If cboCompany.SelectedValue = 2.101 Then
                 SqlCumulative.SelectCommand.Connection.ConnectionString = "workstation id=192.168.10.201 ;packet size=4096;user id=reportuser;data" & _
-                " source=""192.168.10.201"";persist security info=True;initial catalog=ISS;password=<password>"
+                " source=""" & New CProfile(AppPath & "PAP.INI", "CumulativeServerInfo").Item("ISS", "192.168.10.201") & """;persist security info=True;initial catalog=ISS;password=<password>"
             ElseIf cboCompany.SelectedValue = 1.101 Then
                 SqlCumulative.SelectCommand.Connection.ConnectionString = "workstation id=192.168.1.201 ;packet size=4096;user id=reportuser;data so" & _
-                "urce=""192.168.1.201"";persist security info=True;initial catalog=SaleMIS;password=<password>"
+                "urce=""" & New CProfile(AppPath & "PAP.INI", "CumulativeServerInfo").Item("SaleMIS", "192.168.1.201") & """;persist security info=True;initial catalog=SaleMIS;password=<password>"
             End If
             ' Same query shape as the load query, with rows grouped and ordered by product group
             ' first.

@@ -17,6 +17,8 @@ Module mdlPublic
     Public Sub Main()
         StrCommandLine = Command()
         AppPath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & System.IO.Path.DirectorySeparatorChar
+        ' HKCU\SOFTWARE, which Windows always has and a new Mono registry lacks.
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE").Close()
         Application.Run(OpenForm(Split(StrCommandLine.Trim)))
     End Sub
 
