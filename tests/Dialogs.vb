@@ -1,27 +1,60 @@
 ''' <summary>
-''' Answers the message boxes that a call opens on this thread, keeping the caption and text of
-''' each. Mono's message box is a Form of its own; its text is read from the form's field.
+''' Answers the modal dialogs that a call opens on this thread, as a user would: message boxes
+''' get the answer given (their caption and text are kept), a file dialog gets Files typed into its
+''' name box and Open (Nothing cancels it), page setup gets OK, and a print preview is closed after
+''' its pages are counted. Mono's dialogs are forms of their own, read through their fields.
 ''' </summary>
 Public Class Dialogs
     Implements IDisposable
 
     Public ReadOnly Texts As New List(Of String)
+    Public Files As String
+    Public PreviewPages As Integer = -1
     Private ReadOnly pAnswer As DialogResult
     Private ReadOnly pAnswered As New HashSet(Of Form)
     Private WithEvents pTimer As New Timer With {.Interval = 50}
+    Private Const Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
-    Public Sub New(ByVal aAnswer As DialogResult)
+    Public Sub New(ByVal aAnswer As DialogResult, Optional ByVal aFiles As String = Nothing)
         pAnswer = aAnswer
+        Files = aFiles
         pTimer.Start()
     End Sub
 
+    Private Shared Function Field(ByVal aObject As Object, ByVal aType As Type, ByVal aName As String) As Object
+        Return aType.GetField(aName, Flags).GetValue(aObject)
+    End Function
+
     Private Sub pTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles pTimer.Tick
         For Each aForm As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If aForm.GetType().Name = "MessageBoxForm" AndAlso aForm.Visible AndAlso pAnswered.Add(aForm) Then
-                Dim aField = aForm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                Texts.Add(aForm.Text & ": " & CStr(aField.GetValue(aForm)))
-                aForm.DialogResult = pAnswer
-            End If
+            If Not aForm.Visible OrElse pAnswered.Contains(aForm) Then Continue For
+            Select Case aForm.GetType().Name
+                Case "MessageBoxForm"
+                    pAnswered.Add(aForm)
+                    Texts.Add(aForm.Text & ": " & CStr(Field(aForm, aForm.GetType(), "msgbox_text")))
+                    aForm.DialogResult = pAnswer
+                Case "DialogForm"
+                    pAnswered.Add(aForm)
+                    Dim aOwner As Object = Field(aForm, aForm.GetType(), "owner")
+                    Texts.Add(aOwner.GetType().Name)
+                    If TypeOf aOwner Is FileDialog Then
+                        If Files Is Nothing Then
+                            GetType(FileDialog).GetMethod("OnClickCancelButton", Flags).Invoke(aOwner, {Nothing, EventArgs.Empty})
+                        Else
+                            CType(Field(aOwner, GetType(FileDialog), "fileNameComboBox"), ComboBox).Text = Files
+                            GetType(FileDialog).GetMethod("OnClickOpenSaveButton", Flags).Invoke(aOwner, {Nothing, EventArgs.Empty})
+                        End If
+                    Else
+                        aForm.DialogResult = DialogResult.OK
+                    End If
+                Case "PrintPreviewDialog"
+                    Dim aControl As PrintPreviewControl = CType(aForm, PrintPreviewDialog).PrintPreviewControl
+                    Dim aPages As Array = CType(Field(aControl, GetType(PrintPreviewControl), "page_infos"), Array)
+                    If aPages Is Nothing Then Continue For
+                    pAnswered.Add(aForm)
+                    PreviewPages = aPages.Length
+                    aForm.Close()
+            End Select
         Next
     End Sub
 

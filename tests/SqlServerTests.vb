@@ -8,7 +8,7 @@ Public Class SqlServerTests
 
     Public Sub New(ByVal aDb As StandIn)
         pDb = aDb
-        ElmeLin.cn = New ElmeLin.CConnection(aDb.ConnectionString)
+        aDb.Reset()
     End Sub
 
     <Fact>

@@ -19,6 +19,21 @@ Public Class StandIn
         pProcess = Process.Start(New ProcessStartInfo("dotnet", """" & aServer & """ """ & aFile & """ " & aPort) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         pProcess.StandardOutput.ReadLine()
         ConnectionString = "Server=127.0.0.1," & aPort & ";DataBase=Common;Pwd=x;User ID=sa;Connect Timeout=10"
+        ' PAP.INI of a program folder of its own, pointing every setting at this server.
+        Folder = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(Folder)
+        Dim aPassword As String = ElmeLin.Security.EncodeStr("x")
+        File.WriteAllLines(Folder & "PAP.INI", {"[ServerInfo]", "Server=127.0.0.1," & aPort, "UserID=sa", "Password=" & aPassword, "Timeout=10",
+                                                 "[AlertServerInfo]", "Server=127.0.0.1," & aPort, "UserID=sa", "Password=" & aPassword, "Timeout=10",
+                                                 "[CumulativeServerInfo]", "SaleMIS=127.0.0.1," & aPort, "ISS=127.0.0.1," & aPort})
+        Reset()
+    End Sub
+
+    Public ReadOnly Folder As String
+
+    ''' <summary>Points the program at this server again, as the start does.</summary>
+    Public Sub Reset()
+        ElmeLin.AppPath = Folder
         ElmeLin.cn = New ElmeLin.CConnection(ConnectionString)
         ElmeLin.CnAlerts = New ElmeLin.CConnection(ConnectionString)
     End Sub
