@@ -416,7 +416,7 @@ Public Class frmManagement
         Dim regKey As Microsoft.Win32.RegistryKey
 
         regKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(lstSystem.SelectedValue.ToString)
-        regKey.SetValue("Path", OpenFileDialog1.FileName)
+        regKey.SetValue("Path", System.IO.Path.GetDirectoryName(OpenFileDialog1.FileName))
     End Sub
     Private Function GetLastExePathinReg(ByVal SystemID As String) As String
         Dim regKey As Microsoft.Win32.RegistryKey
@@ -454,10 +454,12 @@ Public Class frmManagement
     End Sub
 
     ''' <summary>
-    ''' SelectedValueChanged is skipped during binding, so the version text is refreshed here after
-    ''' each rebind. This overwrites any version text generated for pending files.
+    ''' The version text is refreshed after each rebind. While cn binds the list, the selection it
+    ''' sets afterwards refreshes it (Mono raises this event before the list holds the new rows).
+    ''' This overwrites any version text generated for pending files.
     ''' </summary>
     Private Sub lstSystemFile_DataSourceChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstSystemFile.DataSourceChanged
+        If cn.Binding Then Exit Sub
         Me.RefreshVersionText()
     End Sub
 

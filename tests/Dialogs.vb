@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Answers the modal dialogs that a call opens on this thread, as a user would: message boxes
-''' get the answer given (their caption and text are kept), a file dialog gets Files typed into its
+''' get Answer (their caption and text are kept), a file dialog gets Files typed into its
 ''' name box and Open (Nothing cancels it), page setup gets OK, and a print preview is closed after
 ''' its pages are counted. Mono's dialogs are forms of their own, read through their fields.
 ''' </summary>
@@ -10,13 +10,13 @@ Public Class Dialogs
     Public ReadOnly Texts As New List(Of String)
     Public Files As String
     Public PreviewPages As Integer = -1
-    Private ReadOnly pAnswer As DialogResult
+    Public Answer As DialogResult
     Private ReadOnly pAnswered As New HashSet(Of Form)
     Private WithEvents pTimer As New Timer With {.Interval = 50}
     Private Const Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
     Public Sub New(ByVal aAnswer As DialogResult, Optional ByVal aFiles As String = Nothing)
-        pAnswer = aAnswer
+        Answer = aAnswer
         Files = aFiles
         pTimer.Start()
     End Sub
@@ -26,17 +26,19 @@ Public Class Dialogs
     End Function
 
     Private Sub pTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles pTimer.Tick
+        pAnswered.RemoveWhere(Function(x) Not x.Visible)
         For Each aForm As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not aForm.Visible OrElse pAnswered.Contains(aForm) Then Continue For
             Select Case aForm.GetType().Name
                 Case "MessageBoxForm"
                     pAnswered.Add(aForm)
                     Texts.Add(aForm.Text & ": " & CStr(Field(aForm, aForm.GetType(), "msgbox_text")))
-                    aForm.DialogResult = pAnswer
+                    aForm.DialogResult = Answer
                 Case "DialogForm"
-                    pAnswered.Add(aForm)
                     Dim aOwner As Object = Field(aForm, aForm.GetType(), "owner")
                     Texts.Add(aOwner.GetType().Name)
+                    ' A file dialog hides its form at once when answered, and shows the same form
+                    ' again the next time it is opened.
                     If TypeOf aOwner Is FileDialog Then
                         If Files Is Nothing Then
                             GetType(FileDialog).GetMethod("OnClickCancelButton", Flags).Invoke(aOwner, {Nothing, EventArgs.Empty})
@@ -45,6 +47,7 @@ Public Class Dialogs
                             GetType(FileDialog).GetMethod("OnClickOpenSaveButton", Flags).Invoke(aOwner, {Nothing, EventArgs.Empty})
                         End If
                     Else
+                        pAnswered.Add(aForm)
                         aForm.DialogResult = DialogResult.OK
                     End If
                 Case "PrintPreviewDialog"
