@@ -762,7 +762,7 @@ Public Class frmAlertPOSSupplier
         BindAlertsGrid()
         ' No current row means the store list is empty, so the form closes without building the
         ' other grids.
-        If grdAlerts.CurrentRowIndex < 0 Then
+        If dvAlerts.Count = 0 Then
             Me.Close()
             Exit Sub
         End If

@@ -56,7 +56,7 @@ Public Class frmAlerts
 
         ' An empty alert list leaves no current row, and the detail binding below reads the
         ' current alert row, so the form closes before reaching it.
-        If Me.grdAlerts.CurrentRowIndex < 0 Then
+        If Me.dvAlerts.Count = 0 Then
             Me.Close()
             Exit Sub
         End If
@@ -360,15 +360,15 @@ Public Class frmAlerts
         Next
     End Sub
     Private Sub grdAlertDetails_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles grdAlertDetails.KeyDown
-        If e.Control And e.KeyValue = Windows.Forms.Keys.P Then Me.GoToPrint()
+        If e.Control And e.KeyCode = Windows.Forms.Keys.P Then Me.GoToPrint()
     End Sub
 
     Private Sub frmAlerts_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        If e.Control And e.KeyValue = Windows.Forms.Keys.P Then Me.GoToPrint()
+        If e.Control And e.KeyCode = Windows.Forms.Keys.P Then Me.GoToPrint()
     End Sub
 
     Private Sub grdAlerts_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles grdAlerts.KeyDown
-        If e.Control And e.KeyValue = Windows.Forms.Keys.P Then Me.GoToPrint()
+        If e.Control And e.KeyCode = Windows.Forms.Keys.P Then Me.GoToPrint()
     End Sub
 
     Private Sub Add_BtnPrint()

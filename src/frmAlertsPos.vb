@@ -59,7 +59,7 @@ Public Class frmAlertsPos
         BindAlertsGrid()
         ' With no current alert row there is nothing to drive the detail grid, so the form closes
         ' before BindAlertDetailsGrid runs, since that method reads the current master row.
-        If grdAlerts.CurrentRowIndex < 0 Then
+        If dvAlerts.Count = 0 Then
             Close()
             Exit Sub
         End If
@@ -401,7 +401,7 @@ Public Class frmAlertsPos
 
     Private Sub grdAlertDetails_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles grdAlertDetails.KeyDown
         ' Key code 80 is Keys.P, so this handles Ctrl+P.
-        If (e.Control And e.KeyValue = 80) Then
+        If (e.Control And e.KeyCode = 80) Then
 
             GoToPrint()
         End If
@@ -409,14 +409,14 @@ Public Class frmAlertsPos
 
     Private Sub frmAlertsPos_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         ' KeyPreview is set on the form, so this handler sees keys typed in any child control.
-        If (e.Control And e.KeyValue = 80) Then
+        If (e.Control And e.KeyCode = 80) Then
 
             GoToPrint()
         End If
     End Sub
 
     Private Sub grdAlerts_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles grdAlerts.KeyDown
-        If (e.Control And e.KeyValue = 80) Then
+        If (e.Control And e.KeyCode = 80) Then
 
             GoToPrint()
         End If

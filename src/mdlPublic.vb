@@ -19,7 +19,12 @@ Module mdlPublic
         AppPath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & System.IO.Path.DirectorySeparatorChar
         ' HKCU\SOFTWARE, which Windows always has and a new Mono registry lacks.
         Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE").Close()
-        Application.Run(OpenForm(Split(StrCommandLine.Trim)))
+        Dim f As Form = OpenForm(Split(StrCommandLine.Trim))
+        Try
+            Application.Run(f)
+        Catch ex As ObjectDisposedException When f.IsDisposed
+            ' Mono: a form that closes itself while it loads (an alert form with no alerts) ends here.
+        End Try
     End Sub
 
     ''' <summary>

@@ -10,6 +10,8 @@ Public Class Dialogs
     Public ReadOnly Texts As New List(Of String)
     Public Files As String
     Public PreviewPages As Integer = -1
+    ''' <summary>How to answer the program's own dialogs, by form type name.</summary>
+    Public ReadOnly Answers As New Dictionary(Of String, Action(Of Form))
     Public Answer As DialogResult
     Private ReadOnly pAnswered As New HashSet(Of Form)
     Private WithEvents pTimer As New Timer With {.Interval = 50}
@@ -29,6 +31,11 @@ Public Class Dialogs
         pAnswered.RemoveWhere(Function(x) Not x.Visible)
         For Each aForm As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not aForm.Visible OrElse pAnswered.Contains(aForm) Then Continue For
+            If Answers.ContainsKey(aForm.GetType().Name) Then
+                pAnswered.Add(aForm)
+                Answers(aForm.GetType().Name)(aForm)
+                Continue For
+            End If
             Select Case aForm.GetType().Name
                 Case "MessageBoxForm"
                     pAnswered.Add(aForm)
