@@ -438,7 +438,7 @@ Namespace Janus.Windows.GridEX
                 pGridRowOf.Clear()
                 pPosition = 0
                 Dim aTable As DataTable = BoundTable
-                If aTable Is Nothing Then Return
+                If aTable Is Nothing OrElse pRootTable.Columns.Count = 0 Then Return
                 Dim aColumns As GridEXColumnCollection = pRootTable.Columns
                 Dim i As Integer
                 Dim aVisibleCount As Integer = 0
