@@ -56,4 +56,68 @@ Public Class SqlServerTests
         Assert.Equal(1, CInt(ElmeLin.cn.ExecuteScaler("SELECT 1")))
     End Sub
 
+    <Fact>
+    Public Sub ReadersAdaptersAndListsComeThroughCConnection()
+        Using d As New Dialogs(DialogResult.OK)
+            pDb.Execute("INSERT INTO v_Users VALUES (1, @p0); INSERT INTO v_Users VALUES (2, @p1); INSERT INTO v_Users VALUES (3, @p2)", "مريم", "علي", "رضا")
+            pDb.Execute("INSERT INTO ___uBackupPath VALUES (@p0, @p1, @p2, @p3)", "Common", "1405/09/20", "/b/c.bak", "/b/c.log")
+            pDb.Execute("CREATE PROCEDURE ___Test_Users @min int AS SELECT userid, username FROM v_Users WHERE userid >= @min ORDER BY userid")
+
+            Dim aReturn As Integer
+            Using aReader As SqlDataReader = ElmeLin.cn.CallSP("___Test_Users", aReturn, New SqlParameter("@min", SqlDbType.Int), 2)
+                Dim aNames As New List(Of String)
+                While aReader.Read()
+                    aNames.Add(aReader.GetString(1))
+                End While
+                Assert.Equal({"علي", "رضا"}, aNames)
+            End Using
+
+            Dim ds As New DataSet
+            ElmeLin.cn.NewSqldataAdapter("SELECT userid FROM v_Users", ds)
+            Assert.Equal(3, ds.Tables("TBL").Rows.Count)
+
+            Dim aOpened As Boolean
+            Dim aDr As SqlDataReader = Nothing
+            ElmeLin.cn.NewSqldataReader("SELECT username FROM v_Users WHERE userid = 3", aOpened, aDr)
+            Assert.True(aOpened AndAlso aDr.Read())
+            Assert.Equal("رضا", aDr(0))
+            aDr.Close()
+            ElmeLin.cn.CloseConnection()
+
+            Dim dsUsers As New DataSet
+            ElmeLin.cn.Fill_DsPersonel(New ComboBox, dsUsers, "Where userid > 1")
+            Assert.Equal({"علي", "رضا"}, dsUsers.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("Name")))
+
+            Dim lst As New CheckedListBox
+            ElmeLin.cn.LoadLstBackUp(lst)
+            Dim aItem As ElmeLin.ClsCmb = lst.Items(0)
+            Assert.Equal({"Common", "1405/09/20"}, {aItem.ID, aItem.ToString})
+            Assert.Empty(d.Texts)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BindComponentTakesATableOrAQueryAndKeepsTheSelection()
+        pDb.Execute("INSERT INTO cumulative_Company VALUES (3, @p0); INSERT INTO cumulative_Company VALUES (4, @p1); INSERT INTO cumulative_Company VALUES (5, @p2)", "ج", "الف", "ب")
+        Dim cmb As New ComboBox, lst As New ListBox
+        Using f As New Form
+            f.Controls.AddRange({cmb, lst})
+            ' A bare name is a table, listed by the display column; anything else is the query.
+            ElmeLin.cn.BindComponent(cmb, "cumulative_Company", "CompanyName", "CompanyId")
+            Assert.Equal({"الف", "ب", "ج"}, cmb.Items.Cast(Of DataRowView).Select(Function(r) r("CompanyName")))
+            Assert.Equal(0, cmb.SelectedIndex)
+            ElmeLin.cn.BindComponent(lst, "SELECT CompanyId, CompanyName FROM cumulative_Company WHERE CompanyId > @p ORDER BY CompanyId", "CompanyName", "CompanyId", 3)
+            Assert.Equal({"الف", "ب"}, lst.Items.Cast(Of DataRowView).Select(Function(r) r("CompanyName")))
+
+            ' The selection is kept through a rebind, and held to the last row when the list shrinks.
+            cmb.SelectedIndex = 2
+            ElmeLin.cn.BindComponent(cmb, "cumulative_Company", "CompanyName", "CompanyId")
+            Assert.Equal(2, cmb.SelectedIndex)
+            lst.SelectedIndex = 1
+            ElmeLin.cn.BindComponent(lst, "SELECT CompanyId, CompanyName FROM cumulative_Company WHERE CompanyId > @p ORDER BY CompanyId", "CompanyName", "CompanyId", 4)
+            Assert.Equal(0, lst.SelectedIndex)
+            Assert.Equal(5D, CDec(lst.SelectedValue))
+        End Using
+    End Sub
+
 End Class
