@@ -588,6 +588,16 @@ Namespace Janus.Windows.GridEX
             pNextRow = 0
         End Sub
 
+        ''' <summary>A landscape page as a paper of swapped sides (Mono's preview draws the paper as given).</summary>
+        Protected Overrides Sub OnQueryPageSettings(ByVal e As QueryPageSettingsEventArgs)
+            MyBase.OnQueryPageSettings(e)
+            Dim aPaper As PaperSize = e.PageSettings.PaperSize
+            If e.PageSettings.Landscape AndAlso aPaper.Width < aPaper.Height Then
+                e.PageSettings.PaperSize = New PaperSize(aPaper.PaperName, aPaper.Height, aPaper.Width)
+                e.PageSettings.Landscape = False
+            End If
+        End Sub
+
         Protected Overrides Sub OnPrintPage(ByVal e As PrintPageEventArgs)
             MyBase.OnPrintPage(e)
             Dim aColumns As New List(Of DataGridViewColumn)

@@ -244,7 +244,7 @@ Class Engine
     ''' <summary>The SQL Server type of a declared column type, or of an expression's values.</summary>
     Private Shared Function ColumnType(ByVal aDeclared As String, ByVal aRows As List(Of Object()), ByVal i As Integer) As TdsType
         Dim m As Match = Regex.Match(aDeclared, "^(\w+)\s*(\(\s*(\d+|max)\s*(,\s*(\d+)\s*)?\))?")
-        Dim aName As String = m.Groups(1).Value
+        Dim aName As String = m.Groups(1).Value.Replace("float_", "")
         Select Case aName
             Case "bigint" : Return NewType(&H26, 8)
             Case "int", "integer" : Return NewType(&H26, 4)
@@ -320,6 +320,8 @@ Class Engine
         s = Regex.Replace(s, "\b(scope_identity\s*\(\s*\)|@@identity)", "last_insert_rowid()", Opts)
         s = Regex.Replace(s, "\bint\s+identity\s*\(\s*\d+\s*,\s*\d+\s*\)(\s+not\s+null)?\s+primary\s+key", "INTEGER PRIMARY KEY AUTOINCREMENT", Opts)
         s = Regex.Replace(s, "\bgetdate\s*\(\s*\)", "datetime('now','localtime')", Opts)
+        ' Decimal columns keep their values as SQLite REALs, so sums of them stay fractional.
+        s = Regex.Replace(s, "\b(decimal|numeric|money)\b", "float_$1", Opts)
         ' CONVERT(type, x) becomes CAST(x AS type)
         Dim m As Match = Regex.Match(s, "\bconvert\s*\(", Opts)
         While m.Success
