@@ -1,12 +1,9 @@
 ''' <summary>The three alert screens, started as the program starts them, on the stand-in.</summary>
 Public Class AlertTests
-    Implements IClassFixture(Of StandIn)
-
-    Private ReadOnly pDb As StandIn
+    Inherits DbTest
 
     Public Sub New(ByVal aDb As StandIn)
-        pDb = aDb
-        aDb.Reset()
+        MyBase.New(aDb)
     End Sub
 
     Private Shared Function Open(ByVal ParamArray aArgs() As String) As Form

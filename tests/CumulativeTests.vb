@@ -2,14 +2,11 @@ Imports Microsoft.Win32
 
 ''' <summary>The national sales report, started as the program starts it, on the stand-in.</summary>
 Public Class CumulativeTests
-    Implements IClassFixture(Of StandIn)
-
-    Private ReadOnly pDb As StandIn
+    Inherits DbTest
     Private Shared pLoaded As Boolean
 
     Public Sub New(ByVal aDb As StandIn)
-        pDb = aDb
-        aDb.Reset()
+        MyBase.New(aDb)
         If pLoaded Then Return
         pLoaded = True
         aDb.Execute("INSERT INTO cumulative_Company VALUES (1.101, @p0); INSERT INTO cumulative_Company VALUES (2.101, @p1)", "شركت الف", "شركت ب")

@@ -1,12 +1,9 @@
 ''' <summary>The three forms that read their layout from resources open usable.</summary>
 Public Class FormLayoutTests
-    Implements IClassFixture(Of StandIn)
-
-    Private ReadOnly pDb As StandIn
+    Inherits DbTest
 
     Public Sub New(ByVal aDb As StandIn)
-        pDb = aDb
-        aDb.Reset()
+        MyBase.New(aDb)
     End Sub
 
     ''' <summary>Every shown control lies inside its parent, clear of its undocked siblings.</summary>

@@ -1,12 +1,9 @@
 ''' <summary>frmManagement's jobs, through its own handlers, on the stand-in.</summary>
 Public Class ManagementTests
-    Implements IClassFixture(Of StandIn)
-
-    Private ReadOnly pDb As StandIn
+    Inherits DbTest
 
     Public Sub New(ByVal aDb As StandIn)
-        pDb = aDb
-        aDb.Reset()
+        MyBase.New(aDb)
     End Sub
 
     Private Shared Function NewFolder() As String

@@ -2,13 +2,10 @@ Imports System.Data.SqlClient
 
 ''' <summary>db/schema.sql, made into a database by the stand-in, read as the forms read it.</summary>
 Public Class SchemaTests
-    Implements IClassFixture(Of StandIn)
-
-    Private ReadOnly pDb As StandIn
+    Inherits DbTest
 
     Public Sub New(ByVal aDb As StandIn)
-        pDb = aDb
-        aDb.Reset()
+        MyBase.New(aDb)
     End Sub
 
     <Fact>

@@ -2,13 +2,10 @@ Imports System.Data.SqlClient
 
 ''' <summary>The program's database calls (CConnection) against the SQL Server stand-in.</summary>
 Public Class SqlServerTests
-    Implements IClassFixture(Of StandIn)
-
-    Private ReadOnly pDb As StandIn
+    Inherits DbTest
 
     Public Sub New(ByVal aDb As StandIn)
-        pDb = aDb
-        aDb.Reset()
+        MyBase.New(aDb)
     End Sub
 
     <Fact>

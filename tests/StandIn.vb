@@ -51,3 +51,15 @@ Public Class StandIn
         pProcess.WaitForExit()
     End Sub
 End Class
+
+''' <summary>A test class on the stand-in that every test of the class shares.</summary>
+Public MustInherit Class DbTest
+    Implements IClassFixture(Of StandIn)
+
+    Protected ReadOnly pDb As StandIn
+
+    Protected Sub New(ByVal aDb As StandIn)
+        pDb = aDb
+        aDb.Reset()
+    End Sub
+End Class

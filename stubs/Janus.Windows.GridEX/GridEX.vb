@@ -8,47 +8,35 @@ Imports System.Drawing.Printing
 Namespace Janus.Windows.GridEX
 
     Public Enum InheritableBoolean
-        [Default]
         [False]
         [True]
     End Enum
 
     Public Enum ButtonAppearance
         [Default]
-        Regular
-        Flat
     End Enum
 
     Public Enum EnterKeyBehavior
-        None
         NextCell
-        NextRow
     End Enum
 
     Public Enum GroupMode
-        [Default]
         Collapsed
-        Expanded
     End Enum
 
     Public Enum GroupRowVisualStyle
-        [Default]
         Outlook
     End Enum
 
     Public Enum GroupTotals
-        [Default]
-        [False]
         [True]
     End Enum
 
     Public Enum VisualStyle
-        Standard
         Office2003
     End Enum
 
     Public Enum SelectionMode
-        SingleSelection
         MultipleSelection
     End Enum
 
@@ -59,13 +47,11 @@ Namespace Janus.Windows.GridEX
 
     Public Enum TextAlignment
         Near
-        Center
         Far
     End Enum
 
     Public Enum GroupInterval
         [Default]
-        Value
     End Enum
 
     Public Class RowLoadEventArgs
@@ -449,8 +435,7 @@ Namespace Janus.Windows.GridEX
                     aGridColumn.Width = Math.Max(aCol.Width, 5)
                     aGridColumn.SortMode = DataGridViewColumnSortMode.NotSortable
                     aGridColumn.DefaultCellStyle.Format = aCol.FormatString
-                    aGridColumn.DefaultCellStyle.Alignment = IIf(aCol.TextAlignment = TextAlignment.Far, DataGridViewContentAlignment.MiddleRight,
-                        IIf(aCol.TextAlignment = TextAlignment.Center, DataGridViewContentAlignment.MiddleCenter, DataGridViewContentAlignment.MiddleLeft))
+                    aGridColumn.DefaultCellStyle.Alignment = IIf(aCol.TextAlignment = TextAlignment.Far, DataGridViewContentAlignment.MiddleRight, DataGridViewContentAlignment.MiddleLeft)
                     aGridColumn.DefaultCellStyle.BackColor = aCol.CellStyle.BackColor
                     If aCol.CellStyle.FontBold = TriState.True Then aGridColumn.DefaultCellStyle.Font = New Font(Font, FontStyle.Bold)
                     aGridColumn.Visible = Not IsHidden(aCol)
