@@ -431,7 +431,8 @@ Public Class frmAlertPOSSupplier
     Public Sub BindAlertDetailsGrid()
 
         Dim strFilter As String = "", strPeymankar As String = "", strNoeghararad As String = ""
-        If Me.grdAlerts.CurrentRowIndex >= 0 And Me.grdSupplier.CurrentRowIndex >= 0 Then
+        ' Mono keeps row 0 current in an empty grid, so an empty supplier list is checked as well.
+        If Me.grdAlerts.CurrentRowIndex >= 0 And Me.grdSupplier.CurrentRowIndex >= 0 And Me.dvAlertSuppliers.Count > 0 Then
             strFilter = Me.dvAlerts(Me.grdAlerts.CurrentRowIndex)("sName").ToString().Replace("'", "''")
             ' These indexes work because grdSupplier is bound directly to dvAlertSuppliers, so
             ' grid row n is view row n under the current filter.

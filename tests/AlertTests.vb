@@ -163,6 +163,9 @@ Public Class AlertTests
             Assert.Equal({"پخش شير"}, Suppliers())
             f.TxtSearch.Text = "ش"
             Assert.Equal({"پخش شير"}, Suppliers())
+            f.TxtSearch.Text = "xyz"
+            Assert.Empty(Suppliers())
+            Assert.Empty(Products())
             f.TxtSearch.Text = ""
             Assert.Equal(3, Suppliers().Length)
 
