@@ -130,6 +130,7 @@ Public Class AlertTests
             f.grdAlerts.CurrentRowIndex = 1
             Button(f.grdAlertDetails, "Excel").PerformClick()
             Assert.Equal("SaveFileDialog", d.Texts.Last())
+            Assert.False(File.Exists(aFile))
             d.Files = aFile
             Button(f.grdAlertDetails, "Excel").PerformClick()
             Assert.Equal("هشدار: عمليات با موفقيت به اتمام رسيد", d.Texts.Last())
