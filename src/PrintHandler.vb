@@ -17,7 +17,8 @@ Namespace Global.Rpt.UI.Win.Classes
         Private WithEvents pDocument As New PrintDocument
 
         ''' <summary>
-        ''' aCompanySystemID names the alert's system; aLandscape turns the pages sideways.
+        ''' aCompanySystemID is the alert's system, which the page does not show; aLandscape turns the
+        ''' pages sideways.
         ''' </summary>
         Public Sub New(ByVal aDataSet As DataSet, ByVal aDataGrid As DataGrid, ByVal aCompanySystemID As Integer, ByVal aTitle As String, ByVal aFontName As String, ByVal aTitleFontName As String, ByVal aLandscape As Boolean)
             pTable = aDataSet.Tables(0)
