@@ -248,14 +248,11 @@ Class Engine
         Select Case aName
             Case "bigint" : Return NewType(&H26, 8)
             Case "int", "integer" : Return NewType(&H26, 4)
-            Case "smallint" : Return NewType(&H26, 2)
-            Case "tinyint" : Return NewType(&H26, 1)
             Case "bit" : Return NewType(&H68, 1)
             Case "decimal", "numeric"
                 Return NewType(&H6A, 17, CByte(If(m.Groups(3).Success, CInt(m.Groups(3).Value), 18)), CByte(If(m.Groups(5).Success, CInt(m.Groups(5).Value), 0)))
-            Case "money" : Return NewType(&H6A, 17, 19, 4)
             Case "float", "double" : Return NewType(&H6D, 8)
-            Case "datetime", "date", "smalldatetime" : Return NewType(&H6F, 8)
+            Case "datetime" : Return NewType(&H6F, 8)
             Case "image", "varbinary", "binary", "blob" : Return NewType(&HA5, &HFFFF)
         End Select
         Dim aMaxBytes As Integer = 0
@@ -321,7 +318,7 @@ Class Engine
         s = Regex.Replace(s, "\bint\s+identity\s*\(\s*\d+\s*,\s*\d+\s*\)(\s+not\s+null)?\s+primary\s+key", "INTEGER PRIMARY KEY AUTOINCREMENT", Opts)
         s = Regex.Replace(s, "\bgetdate\s*\(\s*\)", "datetime('now','localtime')", Opts)
         ' Decimal columns keep their values as SQLite REALs, so sums of them stay fractional.
-        s = Regex.Replace(s, "\b(decimal|numeric|money)\b", "float_$1", Opts)
+        s = Regex.Replace(s, "\b(decimal|numeric)\b", "float_$1", Opts)
         ' CONVERT(type, x) becomes CAST(x AS type)
         Dim m As Match = Regex.Match(s, "\bconvert\s*\(", Opts)
         While m.Success
