@@ -76,31 +76,18 @@ Class Engine
             Dim aMasks As New List(Of String)
             Dim m As Match = Regex.Match(Mask(aDefinition, aMasks), "^\s*create\s+proc(edure)?\s+[^\s(]+\s*\(?(.*?)\)?\s*\bas\b(.*)$", Opts)
             Dim aVars As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
-            Dim aDeclared As New List(Of String)
+            ' The parameters by name, or by position where the call names none.
             Dim i As Integer = 0
-            For Each aParam As String In SplitTopLevel(m.Groups(2).Value, ","c)
-                Dim p As Match = Regex.Match(aParam.Trim, "^(@\w+)\s+[^=]*?(=\s*(.+?))?\s*(\b(output|out)\b)?$", Opts)
-                If Not p.Success Then Continue For
-                Dim aParamName As String = p.Groups(1).Value
-                aDeclared.Add(aParamName)
-                Dim aArg As RpcParameter = aArgs.Find(Function(a) String.Equals(a.Name, aParamName, StringComparison.OrdinalIgnoreCase))
+            For Each aParam As Match In Regex.Matches(m.Groups(2).Value, "@\w+")
+                Dim aArg As RpcParameter = aArgs.Find(Function(a) String.Equals(a.Name, aParam.Value, StringComparison.OrdinalIgnoreCase))
                 If aArg Is Nothing AndAlso i < aArgs.Count AndAlso aArgs(i).Name = "" Then aArg = aArgs(i)
-                If aArg IsNot Nothing Then
-                    aVars(aParamName) = aArg.Value
-                ElseIf p.Groups(3).Success Then
-                    aVars(aParamName) = Scalar(Unmask(p.Groups(3).Value, aMasks), aVars)
-                Else
-                    aVars(aParamName) = Nothing
-                End If
+                aVars(aParam.Value) = If(aArg Is Nothing, Nothing, aArg.Value)
                 i += 1
             Next
             Dim aBody As String = Regex.Replace(Unmask(m.Groups(3).Value, aMasks), "^\s*begin\b(.*)\bend\s*;?\s*$", "$1", Opts)
             Dim aReturn As Integer = Run(aBody, aVars, aResults)
             For Each aArg As RpcParameter In aArgs
                 If aArg.IsOutput AndAlso aVars.ContainsKey(aArg.Name) Then aArg.Value = aVars(aArg.Name)
-            Next
-            For k As Integer = 0 To Math.Min(aArgs.Count, aDeclared.Count) - 1
-                If aArgs(k).IsOutput AndAlso aArgs(k).Name = "" Then aArgs(k).Value = aVars(aDeclared(k))
             Next
             Return aReturn
         End SyncLock
@@ -119,27 +106,16 @@ Class Engine
             aVars(m.Groups(1).Value) = Scalar(Unmask(m.Groups(2).Value, aMasks), aVars)
             Return False
         End If
-        If Regex.IsMatch(aStatement, "^set\s+\w+", Opts) OrElse Regex.IsMatch(aStatement, "^(begin|end)$", Opts) Then Return False
-        m = Regex.Match(aStatement, "^declare\s+(@\w+)\s+[^=]*?(=(.*))?$", Opts)
-        If m.Success Then
-            aVars(m.Groups(1).Value) = If(m.Groups(2).Success, Scalar(Unmask(m.Groups(3).Value, aMasks), aVars), Nothing)
-            Return False
-        End If
+        ' EXEC name @a, 1, @b = x: the arguments by position or by name.
         m = Regex.Match(aStatement, "^exec(ute)?\s+([^\s]+)\s*(.*)$", Opts)
         If m.Success Then
             Dim aArgs As New List(Of RpcParameter)
             For Each aArg As String In SplitTopLevel(m.Groups(3).Value, ","c)
                 If aArg.Trim = "" Then Continue For
-                Dim a As Match = Regex.Match(aArg.Trim, "^(@\w+\s*=)?\s*(.+?)(\s+(output|out))?$", Opts)
-                Dim aValue As Object = Scalar(Unmask(a.Groups(2).Value, aMasks), aVars)
-                aArgs.Add(New RpcParameter With {.Name = a.Groups(1).Value.TrimEnd("="c).Trim, .Value = aValue, .IsOutput = a.Groups(3).Success})
+                Dim a As Match = Regex.Match(aArg.Trim, "^(@\w+\s*=)?\s*(.+)$", Opts)
+                aArgs.Add(New RpcParameter With {.Name = a.Groups(1).Value.TrimEnd("="c).Trim, .Value = Scalar(Unmask(a.Groups(2).Value, aMasks), aVars)})
             Next
             CallProcedure(Unmask(m.Groups(2).Value, aMasks), aArgs, aResults)
-            For Each a As Match In Regex.Matches(m.Groups(3).Value, "(@\w+)\s+(output|out)\b", Opts)
-                Dim aTarget As String = a.Groups(1).Value
-                Dim aArg As RpcParameter = aArgs.Find(Function(x) x.IsOutput AndAlso (x.Name = "" OrElse Regex.IsMatch(m.Groups(3).Value, Regex.Escape(x.Name) & "\s*=\s*" & Regex.Escape(aTarget), Opts)))
-                If aArg IsNot Nothing Then aVars(aTarget) = aArg.Value
-            Next
             Return False
         End If
         ' SELECT @a = x, @b = y FROM ...: the first row's values go into the variables.
@@ -314,9 +290,8 @@ Class Engine
         s = Regex.Replace(s, "\bwith\s*\(\s*nolock\s*\)", " ", Opts)
         s = Regex.Replace(s, "\bdbo\s*\.\s*", "", Opts)
         s = Regex.Replace(s, "\bisnull\s*\(", "ifnull(", Opts)
-        s = Regex.Replace(s, "\b(scope_identity\s*\(\s*\)|@@identity)", "last_insert_rowid()", Opts)
+        s = Regex.Replace(s, "\bscope_identity\s*\(\s*\)", "last_insert_rowid()", Opts)
         s = Regex.Replace(s, "\bint\s+identity\s*\(\s*\d+\s*,\s*\d+\s*\)(\s+not\s+null)?\s+primary\s+key", "INTEGER PRIMARY KEY AUTOINCREMENT", Opts)
-        s = Regex.Replace(s, "\bgetdate\s*\(\s*\)", "datetime('now','localtime')", Opts)
         ' Decimal columns keep their values as SQLite REALs, so sums of them stay fractional.
         s = Regex.Replace(s, "\b(decimal|numeric)\b", "float_$1", Opts)
         ' CONVERT(type, x) becomes CAST(x AS type)
