@@ -833,7 +833,8 @@ Public Class frmcumulative
 
             ' Controls(1).Controls(2) and Controls(0) index into the preview dialog's built-in
             ' child controls by position. These lines relabel two of its toolbar items and depend
-            ' on that internal order, which Mono's dialog gets by putting its toolbar second.
+            ' on that internal order.
+            ' Mono's dialog holds its toolbar first; it is put second, where .NET has it.
             PrintPreviewDialog1.Controls.SetChildIndex(PrintPreviewDialog1.Controls.OfType(Of ToolBar).First(), 1)
             PrintPreviewDialog1.Controls(1).Controls(2).Text = "خروج"
             PrintPreviewDialog1.Controls(1).Controls(2).ForeColor = Color.Blue
