@@ -380,8 +380,8 @@ Public Class frmManagement
             ' is cleared further down.
             Me.SetLastExePathinReg()
             FNs = OpenFileDialog1.FileNames
-            ' A cleared list counts as empty even though pFileNames still holds the old names, so
-            ' a new pick replaces them instead of merging.
+            ' With no names pending (none picked yet, or the list cleared), a new pick replaces
+            ' them instead of merging.
             If pFileNames Is Nothing Or lstFileNames.Items.Count = 0 Then
                 pFileNames = FNs
             Else
@@ -536,6 +536,7 @@ Public Class frmManagement
         ' is bound.
         lstFileNames.DataSource = Nothing
         lstFileNames.Items.Clear()
+        pFileNames = Nothing
         lstSystem.Enabled = True
     End Sub
 

@@ -69,7 +69,10 @@ Module mdlPublic
             Case Else
                 Dim f As New frmManagement
                 f.pUserID = aUserID
-                f.CmbSelectedvalue = f.pCompanyID
+                ' The company that the company box lists first (its query orders by Name); 0 with none.
+                ' Asked on a connection of its own: cn stays unopened, so Load shows its whole string.
+                Dim aFirst As Object = New CConnection(aConnectionString).ExecuteScaler("SELECT TOP 1 CompanySN FROM ___vwCompany ORDER BY Name")
+                f.CmbSelectedvalue = If(aFirst.ToString = "", f.pCompanyID, aFirst)
                 Return f
         End Select
     End Function

@@ -57,15 +57,23 @@ Public Class ManagementTests
 
     <Fact>
     Public Sub VersionsAreAddedListedShownAndDeleted()
-        pDb.Execute("INSERT INTO ___uCompany (CompanySN, Name) VALUES (@p0, @p1); INSERT INTO ___uCompanySystem VALUES (11, @p0, 1, @p2, 1); INSERT INTO ___uCompanySystem VALUES (12, @p0, 2, @p3, 0); INSERT INTO ___uUserSystem VALUES (2, 11); INSERT INTO ___uUserSystem VALUES (2, 12)", 3.5D, "شركت ج", "انبار", "حقوق")
+        pDb.Execute("DELETE FROM ___uCompany; INSERT INTO ___uCompany (CompanySN, Name) VALUES (@p0, @p1); INSERT INTO ___uCompany (CompanySN, Name) VALUES (0.5, @p2); INSERT INTO ___uCompanySystem VALUES (11, @p0, 1, @p3, 1); INSERT INTO ___uCompanySystem VALUES (12, @p0, 2, @p4, 0); INSERT INTO ___uUserSystem VALUES (2, 11); INSERT INTO ___uUserSystem VALUES (2, 12)", 3.5D, "شركت ج", "شركت د", "انبار", "حقوق")
         Dim aFolder As String = NewFolder()
         For Each aName As String In {"a.txt", "b.txt", "c.txt"}
             File.WriteAllText(Path.Combine(aFolder, aName), aName)
         Next
         Using d As New Dialogs(DialogResult.OK), f As ElmeLin.frmManagement = Open("frmManagement", "2", "programmer")
-            f.cmbCompany.SelectedValue = 3.5D
+            ' The start chooses the company that the box lists first, by name.
+            Assert.Equal(3.5D, CDec(f.cmbCompany.SelectedValue))
             Assert.Equal({"انبار"}, f.lstSystem.Items.Cast(Of Object).Select(Function(x) f.lstSystem.GetItemText(x)))
             f.lstSystem.SelectedIndex = 0
+            Assert.Equal(0, f.lstSystemFile.Items.Count)
+
+            ' Clear list forgets the picked files: Add then stores nothing.
+            d.Files = Path.Combine(aFolder, "c.txt")
+            f.btnBrowseSystemFile.PerformClick()
+            f.Btn_ListClear.PerformClick()
+            f.btnAdd.PerformClick()
             Assert.Equal(0, f.lstSystemFile.Items.Count)
 
             ' A second pick adds only the names not listed yet; the next Browse starts in the folder.
@@ -77,8 +85,10 @@ Public Class ManagementTests
             Assert.Equal(aFolder, f.OpenFileDialog1.InitialDirectory)
             Assert.Equal(Tools.Jalali.FDate(Tools.Jalali.JToday("SHORT")), f.txtVersion.Text.Substring(0, 10))
 
-            ' Add stores the zipped files as a new version, up to three a system.
+            ' Add stores the zipped files as a new version, up to three a system; each Add takes a
+            ' new pick.
             For i As Integer = 1 To 4
+                If i > 1 Then f.btnBrowseSystemFile.PerformClick()
                 f.txtVersion.Text = "1405/09/2" & i
                 f.btnAdd.PerformClick()
             Next
@@ -90,8 +100,9 @@ Public Class ManagementTests
             Assert.Equal("1405/09/23", f.txtVersion.Text)
 
             ' The chosen version's zip holds the files.
+            f.lstSystemFile.SelectedIndex = 2
             f.btnDisplayZipFiles.PerformClick()
-            Assert.Equal("1405/09/23: a.txt" & vbCrLf & "b.txt" & vbCrLf & "c.txt" & vbCrLf, d.Texts.Last())
+            Assert.Equal("1405/09/21: a.txt" & vbCrLf & "b.txt" & vbCrLf & "c.txt" & vbCrLf, d.Texts.Last())
 
             ' Delete asks first: No keeps the version, Yes removes it.
             d.Answer = DialogResult.No
