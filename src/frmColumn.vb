@@ -1,6 +1,7 @@
 ''' <summary>
-''' Lists the captions of a caption query (a bit 'انتخاب' and a caption 'عنوان ستون' a row) with a
-''' check box each; OK sets ColumnString to the checked captions as a select list.
+''' Lists the captions of a caption query (a row each: the check in its first column, the caption in
+''' its second, whatever they are named) with a check box each; OK sets ColumnString to the checked
+''' captions as a select list.
 ''' </summary>
 Public Class frmColumn
     Inherits System.Windows.Forms.Form
@@ -13,7 +14,7 @@ Public Class frmColumn
         MyBase.New()
         Dim dvColumns As DataView = cn.NewDataView(aSql)
         For Each aRow As DataRowView In dvColumns
-            lstColumns.Items.Add(aRow("عنوان ستون").ToString, CBool(aRow("انتخاب")))
+            lstColumns.Items.Add(aRow(1).ToString, CBool(aRow(0)))
         Next
         lstColumns.CheckOnClick = True
         lstColumns.SetBounds(8, 8, 284, 300)

@@ -139,6 +139,20 @@ Public Class CumulativeTests
             f.btnColumn.PerformClick()
             Assert.Equal("[شركت],[شعبه],[" & aListed(4) & "]", ElmeLin.ColumnString)
             Assert.Equal(3, Captions(f).Length)
+
+            ' A stock layout's caption query names its two columns otherwise.
+            f.rdoPCompany.Checked = True
+            d.Answers("frmColumn") = Sub(x)
+                                         Dim c As ElmeLin.frmColumn = x
+                                         aListed = c.lstColumns.Items.Cast(Of String).ToArray()
+                                         c.lstColumns.SetItemChecked(1, False)
+                                         c.lstColumns.SetItemChecked(3, False)
+                                         c.btnOK.PerformClick()
+                                     End Sub
+            f.btnColumn.PerformClick()
+            Assert.Equal({"شركت", "شعبه", "كد كالا", "نام كالا", "موجودي"}, aListed)
+            Assert.Equal({"شركت", "كد كالا", "موجودي"}, Captions(f))
+            Assert.Empty(d.Texts)
         End Using
     End Sub
 
