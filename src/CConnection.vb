@@ -42,10 +42,10 @@ Public Class CConnection
             If c_Connection.State <> ConnectionState.Open Then
                 c_Connection.Open()
                 didPreviouslyConnect = True
-                Sf.Close()
-                SetDefaultCursor()
-                Return True
             End If
+            Sf.Close()
+            SetDefaultCursor()
+            Return True
         Catch ex As Exception
             Sf.Close()
             SetDefaultCursor()
@@ -357,7 +357,7 @@ Public Class CConnection
         Catch ex As Exception
             ShowException(ex, "CallSP ERROR")
         Finally
-            If aNoneQuery Then
+            If aNoneQuery Or aDr Is Nothing Then
                 CloseConnection()
                 aCmd = Nothing
             End If

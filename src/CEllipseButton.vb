@@ -55,7 +55,10 @@ Public Class CEllipseButton
         Dim ellipsePath As New System.Drawing.Drawing2D.GraphicsPath
         ellipsePath.AddEllipse(rect)
         Dim ctrlRegion As New System.Drawing.Region(ellipsePath)
+        ellipsePath.Dispose()
+        Dim oldRegion As System.Drawing.Region = Control.Region
         Control.Region = ctrlRegion
+        If Not oldRegion Is Nothing Then oldRegion.Dispose()
     End Sub
 
     Private Sub DrawEllipses(ByVal g As Graphics, ByVal aRectangle As Rectangle, ByVal aColor1 As Color, ByVal aColor2 As Color)
@@ -80,7 +83,9 @@ Public Class CEllipseButton
 
         If Enabled Then
 
-            g.DrawString(Me.Text, Me.Font, New SolidBrush(ForeColor), rectf, aText)
+            Using aBrush As New SolidBrush(ForeColor)
+                g.DrawString(Me.Text, Me.Font, aBrush, rectf, aText)
+            End Using
         Else
             ' Disabled text is a white copy one pixel off with grey on top, giving an etched look.
             rectf.Offset(1.0F, 1.0F)
@@ -93,7 +98,9 @@ Public Class CEllipseButton
         ' Focus draws a 6 pixel cyan frame, mostly clipped away by the ellipse, and thins the arcs
         ' inside it.
         If bHasFocus Then
-            g.DrawRectangle(New System.Drawing.Pen(System.Drawing.Color.Cyan, 6), aRectangle)
+            Using aPen As New System.Drawing.Pen(System.Drawing.Color.Cyan, 6)
+                g.DrawRectangle(aPen, aRectangle)
+            End Using
             drawAbleRectangle = Rectangle.Inflate(aRectangle, -3, -3)
             thickness = 2.0
         Else
@@ -112,10 +119,12 @@ Public Class CEllipseButton
             aColor2 = aColor
         End If
 
-        g.DrawArc(New Pen(aColor1, thickness), drawAbleRectangle.Left, drawAbleRectangle.Top, _
-      drawAbleRectangle.Width, drawAbleRectangle.Height, MoveArc, 180)
-        g.DrawArc(New Pen(aColor2, thickness), drawAbleRectangle.Left, drawAbleRectangle.Top, _
-      drawAbleRectangle.Width, drawAbleRectangle.Height, MoveArc + 180, 180)
+        Using aPen1 As New Pen(aColor1, thickness), aPen2 As New Pen(aColor2, thickness)
+            g.DrawArc(aPen1, drawAbleRectangle.Left, drawAbleRectangle.Top, _
+          drawAbleRectangle.Width, drawAbleRectangle.Height, MoveArc, 180)
+            g.DrawArc(aPen2, drawAbleRectangle.Left, drawAbleRectangle.Top, _
+          drawAbleRectangle.Width, drawAbleRectangle.Height, MoveArc + 180, 180)
+        End Using
 
     End Sub
 

@@ -18,6 +18,7 @@ Public Class ClsGetScripts
                 ScriptContent &= vbCrLf
                 ScriptContent &= vbCrLf
                 ScriptContent &= reader.ReadToEnd()
+                reader.Close()
                 ScriptContent &= vbCrLf
                 ScriptContent &= vbCrLf
                 ScriptContent &= "/*************End*******************/"

@@ -70,5 +70,7 @@ Public Class DataGridTextBoxColumn_Color
         Forebrush = New SolidBrush(Color.FromName(source.List(rowNum)("Color")))
         Backbrush = New SolidBrush(Color.DarkGray)
         PaintText(g, bounds, str, Backbrush, Forebrush, alignToRight)
+        Forebrush.Dispose()
+        Backbrush.Dispose()
     End Sub
 End Class

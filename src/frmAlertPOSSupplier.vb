@@ -739,15 +739,15 @@ Public Class frmAlertPOSSupplier
                 ' If the second connection cannot be opened, the method returns with the views
                 ' unset.
                 If Not cnA.OpenConnection() Then Exit Sub
-                cn.OpenConnection()
-                ReadAlerts(cn)
-                cn.CloseConnection()
+                cnA.OpenConnection()
+                ReadAlerts(cnA)
+                cnA.CloseConnection()
             Else
                 ReadAlerts(mdlPublic.cn)
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         Finally
 
         End Try
@@ -759,7 +759,11 @@ Public Class frmAlertPOSSupplier
     ''' call order matters.
     ''' </summary>
     Private Sub frmAlertPOSSupplier_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-
+        ' With no views (reading the alerts failed and the error was shown) the form closes too.
+        If dvAlerts Is Nothing Then
+            Me.Close()
+            Exit Sub
+        End If
         BindAlertsGrid()
         ' No current row means the store list is empty, so the form closes without building the
         ' other grids.
@@ -793,7 +797,7 @@ Public Class frmAlertPOSSupplier
 
             For i = LBound(words) To UBound(words)
                 If words(i) <> "" Then
-                    Str = Str & " and peymankar  Like '%" & words(i).Replace("'", "''") & "%'"
+                    Str = Str & " and peymankar  Like '%" & System.Text.RegularExpressions.Regex.Replace(words(i).Replace("'", "''"), "[\[\]*%]", "[$0]") & "%'"
                 End If
             Next
             Me.BindAlertSupplierGrid(Str)
@@ -857,22 +861,23 @@ Public Class frmAlertPOSSupplier
             Dim objSDF As New SaveFileDialog
             Dim I As Integer
             Dim oCol As DataColumn
-            Dim strFilter As String = "", strPeymankar As String = ""
+            Dim strFilter As String = "", strPeymankar As String = "", strNoegharardad As String = ""
 
             If Me.grdAlerts.CurrentRowIndex >= 0 Then
                 strFilter = Me.dvAlerts(Me.grdAlerts.CurrentRowIndex)("sName").ToString()
                 ' If no supplier row is current, this lookup throws, and the catch below shows the
                 ' message. No file is written.
                 strPeymankar = Me.dvAlertSuppliers(Me.grdSupplier.CurrentRowIndex)("Peymankar").ToString()
+                strNoegharardad = Me.dvAlertSuppliers(Me.grdSupplier.CurrentRowIndex)("Noegharardad").ToString()
             End If
-            ' This query filters by store and supplier but not by Noegharardad. The file can
-            ' therefore hold rows the product grid hides for another contract type.
+            ' Store, supplier and contract type narrow the rows as the product grid does.
             SqlAlert.SelectCommand.CommandText = "Select sName, Peymankar , KalaCode , KalaName , Mojoodi , BuyPriceMojoodi , Matloob , I10, I20, I30 , Di " _
-         & " from  _Vw_AlertSupplier_Product Where Userid = @UserID And sName = @sName And peymankar = @Peymankar "
+         & " from  _Vw_AlertSupplier_Product Where Userid = @UserID And sName = @sName And peymankar = @Peymankar And Noegharardad = @Noegharardad "
             SqlAlert.SelectCommand.Parameters.Clear()
             SqlAlert.SelectCommand.Parameters.AddWithValue("@UserID", UserID)
             SqlAlert.SelectCommand.Parameters.AddWithValue("@sName", strFilter)
             SqlAlert.SelectCommand.Parameters.AddWithValue("@Peymankar", strPeymankar)
+            SqlAlert.SelectCommand.Parameters.AddWithValue("@Noegharardad", strNoegharardad)
 
             ' Fill adds rows to an existing table, so the earlier export's rows are cleared first.
             ' Without this, repeated exports would accumulate rows.
@@ -894,15 +899,16 @@ Public Class frmAlertPOSSupplier
             For I = 0 To DS.Tables("AlertDetail").Columns.Count - 1
                 oCol = DS.Tables("AlertDetail").Columns(I)
 
-                ' A header is written only for columns with a positive PrintWidth extended
-                ' property. Data rows below write every column, so headers and data line up only
-                ' when every column has one.
-                If DS.Tables("AlertDetail").Columns(oCol.ColumnName).ExtendedProperties("PrintWidth") > 0 Then
+                ' A header is written for every column but one whose PrintWidth extended property
+                ' is 0 or less. Data rows below write every column, so a filled table, which has
+                ' no PrintWidth, gets a header above each.
+                If DS.Tables("AlertDetail").Columns(oCol.ColumnName).ExtendedProperties("PrintWidth") Is Nothing OrElse DS.Tables("AlertDetail").Columns(oCol.ColumnName).ExtendedProperties("PrintWidth") > 0 Then
                     ' U+202B is the Unicode right-to-left embedding mark. It makes each header
                     ' read right to left in the spreadsheet.
                     objXL.Write(ChrW(&H202B) & DS.Tables("AlertDetail").Columns(I).Caption & vbTab)
                 End If
             Next
+            objXL.WriteLine()
 
             ' Tables(0) is AlertDetail only while DS holds no other table. DS is filled nowhere
             ' else on this form.
@@ -911,9 +917,7 @@ Public Class frmAlertPOSSupplier
                     oCol = DS.Tables("AlertDetail").Columns(MyColumn.ColumnName)
                     objXL.Write(DS.Tables("AlertDetail").DefaultView(I).Item(MyColumn.ColumnName).ToString & vbTab)
                 Next
-                ' WriteLine(0) writes the text 0 before the line break, so each row ends with an
-                ' extra cell containing 0.
-                objXL.WriteLine(0)
+                objXL.WriteLine()
             Next
             objXL.Close()
             flag = True
@@ -985,7 +989,7 @@ Public Class frmAlertPOSSupplier
 
             For i = LBound(words) To UBound(words)
                 If words(i) <> "" Then
-                    Str = Str & " and peymankar  Like '%" & words(i).Replace("'", "''") & "%'"
+                    Str = Str & " and peymankar  Like '%" & System.Text.RegularExpressions.Regex.Replace(words(i).Replace("'", "''"), "[\[\]*%]", "[$0]") & "%'"
                 End If
             Next
             Me.BindAlertSupplierGrid(Str)

@@ -50,6 +50,11 @@ Public Class frmAlerts
     Private MAXALERTMASTERVISIBLEFIELD As Integer = 4
 #End Region
     Private Sub frmAlerts_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' With no views (reading the alerts failed and the error was shown) the form closes too.
+        If Me.dvAlerts Is Nothing Then
+            Me.Close()
+            Exit Sub
+        End If
 
         InitializeBindings()
         BindAlertsGrid()
@@ -334,7 +339,9 @@ Public Class frmAlerts
                 ReadAlerts(CnAlerts)
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         Finally
+            If Not cnA Is Nothing Then cnA.CloseConnection()
             CnAlerts.CloseConnection()
         End Try
     End Sub

@@ -55,6 +55,11 @@ Public Class frmAlertsPos
     End Sub
 
     Private Sub frmAlertsPos_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        ' With no views (reading the alerts failed and the error was shown) the form closes too.
+        If dvAlerts Is Nothing Then
+            Close()
+            Exit Sub
+        End If
         InitializeBindings()
         BindAlertsGrid()
         ' With no current alert row there is nothing to drive the detail grid, so the form closes
@@ -364,17 +369,18 @@ Public Class frmAlertsPos
                 ' If this connection cannot open, the method returns and the views are left unset.
                 If Not cnA.OpenConnection Then Exit Sub
 
-                cn.OpenConnection()
+                cnA.OpenConnection()
 
-                ReadAlerts(cn)
+                ReadAlerts(cnA)
 
-                cn.CloseConnection()
+                cnA.CloseConnection()
 
             Else
                 ReadAlerts(cn)
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         Finally
         End Try
     End Sub
@@ -487,11 +493,11 @@ Public Class frmAlertsPos
             ' 5 to 9 as nvarchar.
             SqlAlert.SelectCommand.CommandText = "Select Field1 , Field2 , Convert(Bigint,Field3) AS Field3 , " & _
                                                                        "Convert(Bigint,Field4) AS Field4 , " & _
-                                                                       "Convert(nVarChar,Field5) AS Field5 , " & _
-                                                                       "Convert(nVarChar,Field6 ) AS Field6, " & _
-                                                                       "Convert(nVarChar,Field7 ) AS Field7 , " & _
-                                                                       "Convert(nVarChar,Field8 ) AS Field8 , " & _
-                                                                       "Convert(nVarChar,Field9 ) AS Field9 , Field10 , Field11 " & _
+                                                                       "Convert(nVarChar(4000),Field5) AS Field5 , " & _
+                                                                       "Convert(nVarChar(4000),Field6 ) AS Field6, " & _
+                                                                       "Convert(nVarChar(4000),Field7 ) AS Field7 , " & _
+                                                                       "Convert(nVarChar(4000),Field8 ) AS Field8 , " & _
+                                                                       "Convert(nVarChar(4000),Field9 ) AS Field9 , Field10 , Field11 " & _
                                                                " from ___vwAlertDetails_k Where UserId = @UserId and AlertId = @AlertId"
             SqlAlert.SelectCommand.Parameters.Clear()
             SqlAlert.SelectCommand.Parameters.AddWithValue("@UserId", UserID)
@@ -514,14 +520,15 @@ Public Class frmAlertsPos
             For i As Integer = 0 To DS.Tables("AlertDetail").Columns.Count - 1
 
                 C = DS.Tables("AlertDetail").Columns(i)
-                ' Headers are written only for columns whose PrintWidth extended property is above
-                ' 0.
-                If DS.Tables("AlertDetail").Columns(C.ColumnName).ExtendedProperties("PrintWidth") > 0 Then
+                ' Headers are written for every column but one whose PrintWidth extended property
+                ' is 0 or less; a filled table has none, so each column gets its header.
+                If DS.Tables("AlertDetail").Columns(C.ColumnName).ExtendedProperties("PrintWidth") Is Nothing OrElse DS.Tables("AlertDetail").Columns(C.ColumnName).ExtendedProperties("PrintWidth") > 0 Then
                     ' U+202B is the Unicode right-to-left embedding mark; it makes each header
                     ' read right to left.
                     file.Write(ChrW(&H202B) + DS.Tables("AlertDetail").Columns(i).Caption + ControlChars.Tab)
                 End If
             Next
+            file.WriteLine()
             'Write Items
             For i As Integer = 0 To DS.Tables(0).DefaultView.Count - 1
                 For Each C In DS.Tables(0).Columns
@@ -529,8 +536,8 @@ Public Class frmAlertsPos
                     file.Write(DS.Tables("AlertDetail").DefaultView(i).Item(C.ColumnName).ToString _
                      + ControlChars.Tab)
                 Next
-                ' Each row ends with a tab, then the digit 0, then a line break.
-                file.WriteLine(0)
+                ' Each row ends with a tab, then a line break.
+                file.WriteLine()
             Next
             file.Close()
             rValue = True

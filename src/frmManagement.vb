@@ -264,10 +264,10 @@ Public Class frmManagement
         Dim Result As Boolean = False
         Dim sSQL As String
         Dim IsUpdate As Boolean
-        If Not ReadFileToArray(aFileName, arr) Then
-            Return False
-        End If
         Try
+            If Not ReadFileToArray(aFileName, arr) Then
+                Return False
+            End If
             Dim C As System.Data.SqlClient.SqlCommand
 
             Try
@@ -362,6 +362,10 @@ Public Class frmManagement
     End Sub
     Private Sub BrowseSystemFiles()
         Dim FNs() As String
+        ' With no system selected (a company with no enabled systems) there is nothing to pick for.
+        If CDec(lstSystem.SelectedValue) = 0 Then
+            Return
+        End If
         With OpenFileDialog1
             ' With no registry key for the selected system, the dialog starts at C:\.
             .InitialDirectory = Me.GetLastExePathinReg(lstSystem.SelectedValue.ToString)
@@ -417,6 +421,7 @@ Public Class frmManagement
 
         regKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(lstSystem.SelectedValue.ToString)
         regKey.SetValue("Path", System.IO.Path.GetDirectoryName(OpenFileDialog1.FileName))
+        regKey.Close()
     End Sub
     Private Function GetLastExePathinReg(ByVal SystemID As String) As String
         Dim regKey As Microsoft.Win32.RegistryKey
@@ -425,7 +430,8 @@ Public Class frmManagement
         If IsNothing(regKey) Then
             Return "C:\"
         Else
-            Return regKey.GetValue("Path").ToString
+            GetLastExePathinReg = regKey.GetValue("Path").ToString
+            regKey.Close()
         End If
     End Function
 

@@ -142,6 +142,7 @@ Public Class frmcumulative
             chkPercent.Enabled = False
             Label3.Text = "تاريخ و ساعت آخرين بروز رساني : " & LastUpdateDate & " - " & LastUpdateTime
         Catch ex As Exception
+            SqlCumulative.SelectCommand.Connection.Close()
             MessageBox.Show(ex.Message)
         End Try
 
@@ -158,7 +159,8 @@ Public Class frmcumulative
             ' CreateSubKey on an existing key just opens it, so this is harmless on later runs.
             ' The subkey is then reopened writable for the reads below.
             regKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE", True)
-            regKey.CreateSubKey("PAPNETCOLUMN")
+            regKey.CreateSubKey("PAPNETCOLUMN").Close()
+            regKey.Close()
             regKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\PAPNETCOLUMN", True)
             ' Or evaluates both sides. A missing value compares as not equal to 1, and the Is
             ' Nothing test then keeps the box checked. Any stored value other than 1, not only 2,
@@ -875,11 +877,12 @@ Public Class frmcumulative
 
             ' Encoding.Unicode writes UTF-16 with a byte-order mark, which keeps non-Latin
             ' captions and values intact. False overwrites an existing file.
-            Dim sw As New StreamWriter(SaveFile.FileName.Trim, False, System.Text.Encoding.Unicode)
+            Using sw As New StreamWriter(SaveFile.FileName.Trim, False, System.Text.Encoding.Unicode)
 
             For i As Integer = 0 To Ds.Tables("cumulative_SaleFact").Columns.Count() - 1
                 column = Ds.Tables("cumulative_SaleFact").Columns(i)
-                If Ds.Tables("cumulative_SaleFact").Columns(column.ColumnName).ExtendedProperties("PrintWidth") > 0 Then
+                ' A filled table has no PrintWidth, so every column gets its caption.
+                If Ds.Tables("cumulative_SaleFact").Columns(column.ColumnName).ExtendedProperties("PrintWidth") Is Nothing OrElse Ds.Tables("cumulative_SaleFact").Columns(column.ColumnName).ExtendedProperties("PrintWidth") > 0 Then
 
                     ' ChrW(8235) is U+202B, right-to-left embedding, and is placed before every
                     ' field. Chr(9) is the tab delimiter, written after every field including the
@@ -901,7 +904,7 @@ Public Class frmcumulative
                 sw.WriteLine()
             Next
 
-            sw.Close()
+            End Using
             ExportXLS = True
 
         Catch ex As Exception

@@ -92,11 +92,20 @@ Public Class AlertTests
         AddAlert(pDb, 7, 71, "هشدار سرور اصلي", "Red")
         Using aAlertServer As New StandIn()
             AddAlert(aAlertServer, 7, 72, "هشدار سرور هشدارها", "Red")
+            aAlertServer.Execute("INSERT INTO _Vw_AlertSupplier_Store (Userid, sName) VALUES (7, @p0)", "فروشگاه سرور هشدارها")
             pDb.Reset()
             Dim aProfile As New ElmeLin.CProfile(pDb.Folder & "PAP.INI", "AlertServerInfo")
             Dim aMainServer As String = aProfile("Server")
             aProfile("Server") = New SqlClient.SqlConnectionStringBuilder(aAlertServer.ConnectionString).DataSource
+            Dim aServerInfo As New ElmeLin.CProfile(pDb.Folder & "PAP.INI", "ServerInfo")
             Try
+                ' The store alerts come through the server that [ServerInfo] names, not through cn.
+                aServerInfo("Server") = aProfile("Server")
+                Using f As New ElmeLin.frmAlertPOSSupplier With {.UserID = 7}
+                    f.CreateDataSet()
+                    Assert.Equal({"فروشگاه سرور هشدارها"}, f.dvAlerts.Cast(Of DataRowView).Select(Function(r) r("sName")))
+                End Using
+                aServerInfo("Server") = aMainServer
                 Using f As ElmeLin.frmAlerts = Open("frmAlerts", "7")
                     Assert.Equal("هشدار سرور اصلي", f.dvAlerts(0)("عنوان هشدار"))
                 End Using
@@ -106,9 +115,42 @@ Public Class AlertTests
                 End Using
             Finally
                 aProfile("Server") = aMainServer
+                aServerInfo("Server") = aMainServer
                 pDb.Execute("DELETE FROM ___Alerts_Readfrominifile")
             End Try
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub AlertScreensCloseWhenTheirAlertsCannotBeRead()
+        Dim aListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        aListener.Start()
+        Dim aPort As Integer = CType(aListener.LocalEndpoint, Net.IPEndPoint).Port
+        aListener.Stop()
+        Dim aServerInfo As New ElmeLin.CProfile(pDb.Folder & "PAP.INI", "ServerInfo")
+        Dim aMainServer As String = aServerInfo("Server")
+        aServerInfo("Server") = "127.0.0.1," & aPort
+        ' Mono hands an exception in Load to Application.ThreadException, where .NET shows its crash box.
+        Dim aErrors As New List(Of String)
+        Dim aHandler As New Threading.ThreadExceptionEventHandler(Sub(s, e) aErrors.Add(e.Exception.Message))
+        AddHandler Application.ThreadException, aHandler
+        Try
+            Using d As New Dialogs(DialogResult.OK)
+                For Each aName As String In {"frmAlerts", "frmAlertsPos", "frmAlertPOSSupplier"}
+                    Dim f As Form = ElmeLin.OpenForm({aName, "5"})
+                    Try
+                        f.Show()
+                    Catch ex As ObjectDisposedException
+                    End Try
+                    Assert.True(f.IsDisposed, aName)
+                Next
+            End Using
+            Assert.Empty(aErrors)
+        Finally
+            RemoveHandler Application.ThreadException, aHandler
+            aServerInfo("Server") = aMainServer
+            pDb.Reset()
+        End Try
     End Sub
 
     <Fact>
@@ -134,8 +176,8 @@ Public Class AlertTests
             d.Files = aFile
             Button(f.grdAlertDetails, "Excel").PerformClick()
             Assert.Equal("هشدار: عمليات با موفقيت به اتمام رسيد", d.Texts.Last())
-            Assert.Equal({"فروشگاه 2" & vbTab & vbTab & "1000" & vbTab & "1500000" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "0"},
-                         File.ReadAllLines(aFile, Text.Encoding.Unicode).Where(Function(l) l <> ""))
+            Assert.Equal({String.Concat(Enumerable.Range(1, 11).Select(Function(n) ChrW(&H202B) & "Field" & n & vbTab)), "فروشگاه 2" & vbTab & vbTab & "1000" & vbTab & "1500000" & New String(ControlChars.Tab, 8)},
+                         File.ReadAllLines(aFile, Text.Encoding.Unicode))
             f.Close()
             Assert.False(ElmeLin.Flg_ShowAlertPos)
         End Using
@@ -148,6 +190,8 @@ Public Class AlertTests
             pDb.Execute("INSERT INTO _Vw_AlertSupplier_Supplier VALUES (5, @p0, 1, @p1, @p2, 100, 1000000, 2)", s)
             pDb.Execute("INSERT INTO _Vw_AlertSupplier_Product (UserID, sName, Storeid, peymankar, Noegharardad, KalaCode, KalaName, Mojoodi) VALUES (5, @p0, 1, @p1, @p2, @p3, @p4, 60)", s(0), s(1), s(2), "K-" & s(1), "كالاي " & s(0))
         Next
+        ' A product of the central store's پخش البرز under another contract type, which no grid row shows.
+        pDb.Execute("INSERT INTO _Vw_AlertSupplier_Product (UserID, sName, Storeid, peymankar, Noegharardad, KalaCode) VALUES (5, @p0, 1, @p1, @p2, 'K-other')", "فروشگاه مركزي", "پخش البرز", "اماني")
         Dim aFile As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xls")
         Using d As New Dialogs(DialogResult.OK, aFile), f As ElmeLin.frmAlertPOSSupplier = Open("frmAlertPOSSupplier", "5")
             Dim Suppliers As Func(Of String()) = Function() CType(f.grdSupplier.DataSource, DataView).Cast(Of DataRowView).Select(Function(r) CStr(r("peymankar"))).ToArray()
@@ -175,7 +219,9 @@ Public Class AlertTests
             Button(f.grdAlertDetails, "چاپ").PerformClick()
             Assert.True(d.PreviewPages >= 1)
             Button(f.grdAlertDetails, "Excel").PerformClick()
-            Assert.Equal("K-پخش البرز", File.ReadAllLines(aFile, Text.Encoding.Unicode)(0).Split(ControlChars.Tab)(2))
+            Dim aLines As String() = File.ReadAllLines(aFile, Text.Encoding.Unicode)
+            Assert.Equal({"KalaCode", "K-پخش البرز"}, aLines.Select(Function(l) l.Split(ControlChars.Tab)(2).TrimStart(ChrW(&H202B))))
+            Assert.Equal("", aLines(1).Split(ControlChars.Tab).Last())
         End Using
     End Sub
 

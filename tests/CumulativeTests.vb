@@ -190,6 +190,7 @@ Public Class CumulativeTests
             f.btnExcel.PerformClick()
             Assert.Equal("هشدار: عمليات با موفقيت به اتمام رسيد", d.Texts.Last())
             Dim aLines As String() = File.ReadAllLines(aFile, Text.Encoding.Unicode)
+            Assert.Equal({"كد كالا", "نام كالا", "شركت", "شعبه", "موجودي", ""}, aLines(0).Split(ControlChars.Tab).Select(Function(v) v.TrimStart(ChrW(8235))))
             Assert.Equal({"9", "ماست", "شركت ب", "تبريز", "300.000", ""}, aLines(1).Split(ControlChars.Tab).Select(Function(v) v.TrimStart(ChrW(8235))))
             Assert.Equal(3, aLines.Length)
         End Using

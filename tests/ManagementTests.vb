@@ -48,6 +48,12 @@ Public Class ManagementTests
             f.btnSave.PerformClick()
             Assert.Equal(File.ReadAllBytes(aImage), Logo(2.5D))
             Assert.Empty(d.Texts.Where(Function(t) Not t.EndsWith("Dialog")))
+
+            ' A file that is not there: Save shows why and stores nothing.
+            f.txtFilePath.Text = aImage & ".missing"
+            f.btnSave.PerformClick()
+            Assert.Contains("arm.png.missing", d.Texts.Last())
+            Assert.Equal(File.ReadAllBytes(aImage), Logo(2.5D))
         End Using
 
         Using f As ElmeLin.frmManagement = Open("frmManagement", "1")
@@ -112,6 +118,13 @@ Public Class ManagementTests
             f.btnDelete.PerformClick()
             Assert.Equal(2, CInt(ElmeLin.cn.ExecuteScaler("SELECT count(*) FROM ___uSystemFile WHERE CompanySystemID = 11")))
             Assert.Equal(2, f.lstSystemFile.Items.Count)
+
+            ' A company with no systems for the user: Browse opens nothing.
+            f.cmbCompany.SelectedIndex = 1
+            Assert.Equal(0, f.lstSystem.Items.Count)
+            Dim aShown As Integer = d.Texts.Count
+            f.btnBrowseSystemFile.PerformClick()
+            Assert.Equal(aShown, d.Texts.Count)
         End Using
     End Sub
 
