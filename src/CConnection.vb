@@ -305,7 +305,7 @@ Public Class CConnection
         Dim aCmd As SqlCommand
         Dim aPrms As SqlParameterCollection
         Dim aPrm As SqlParameter
-        Dim Flag1 As Boolean
+        Dim aNoValue As Boolean
         Dim aSrcParam As SqlParameter
         Dim aDr As SqlDataReader
         aCmd = New SqlCommand(aSPName, c_Connection)
@@ -323,8 +323,8 @@ Public Class CConnection
             End If
         Next i
         For i = 0 To aParamCount - 1
-            Flag1 = i + aParamCount > UBound(aParams) OrElse IsNothing(aParams(i + aParamCount))
-            If Flag1 = False Then
+            aNoValue = i + aParamCount > UBound(aParams) OrElse IsNothing(aParams(i + aParamCount))
+            If aNoValue = False Then
                 aSrcParam = aParams(i)
                 aSrcParam.Value = aParams(i + aParamCount)
             Else

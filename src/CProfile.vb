@@ -110,11 +110,11 @@ Public Class CProfile
     ''' <summary>
     ''' True only when the API reports success with a nonzero result.
     ''' </summary>
-    Private Function VBWritePrivateProfileString(ByVal IniFile As String, ByVal mSection As String, ByRef key As String, ByVal Text_Renamed As String) As Boolean
+    Private Function VBWritePrivateProfileString(ByVal IniFile As String, ByVal mSection As String, ByRef key As String, ByVal aText As String) As Boolean
 
 
         Dim k As Integer
-        k = WritePrivateProfileStringByKeyName(mSection, key, Text_Renamed, IniFile)
+        k = WritePrivateProfileStringByKeyName(mSection, key, aText, IniFile)
         Return (k <> 0)
 
     End Function

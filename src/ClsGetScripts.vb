@@ -6,13 +6,13 @@ Public Class ClsGetScripts
     ''' </summary>
     Public Shared Function GetScriptContent() As String
         Dim ScriptContent As String = ""
-        Dim MysccMain As New OpenFileDialog
-        MysccMain.Multiselect = True
-        MysccMain.DefaultExt = "sql"
-        MysccMain.ShowDialog()
+        Dim ScriptDialog As New OpenFileDialog
+        ScriptDialog.Multiselect = True
+        ScriptDialog.DefaultExt = "sql"
+        ScriptDialog.ShowDialog()
         ' FileName is empty when the dialog is cancelled, so cancelling returns an empty string.
-        If MysccMain.FileName <> String.Empty Then
-            For Each File As String In MysccMain.FileNames
+        If ScriptDialog.FileName <> String.Empty Then
+            For Each File As String In ScriptDialog.FileNames
                 Dim reader As TextReader = New StreamReader(File)
                 ScriptContent &= "/*************" & File.ToString & "*******************/"
                 ScriptContent &= vbCrLf

@@ -72,7 +72,7 @@ Public Class frmAlertPOSSupplier
 
         'Construct and set the table style
         grdAlerts.TableStyles.Clear()
-        Dim dgTableStyleCustomers As New DataGridTableStyle
+        Dim dgTableStyleGenerated As New DataGridTableStyle
         Dim AlertsTableStyle As New DataGridTableStyle
 
         With AlertsTableStyle
@@ -93,14 +93,14 @@ Public Class frmAlertPOSSupplier
 
         grdAlerts.SuspendLayout()
         grdAlerts.TableStyles.Clear()
-        grdAlerts.TableStyles.Add(dgTableStyleCustomers)
+        grdAlerts.TableStyles.Add(dgTableStyleGenerated)
         ' The counter counts every column up to the limit, hidden ones included. With 25 source
         ' columns, columns 21 to 25 get width 0.
         Dim columnCounter As Integer = 1
 
         ' The columns come from the style just added to the grid, as it stands after the Add
         ' above. If it holds no column styles, AlertsTableStyle ends up with no columns either.
-        For Each dcStyle As DataGridColumnStyle In dgTableStyleCustomers.GridColumnStyles
+        For Each dcStyle As DataGridColumnStyle In dgTableStyleGenerated.GridColumnStyles
             'Construct the textbox grid column style
             Dim DgtxtBoxCol As New DataGridTextBoxColumn_Color()
             Dim dgv As New Windows.Forms.DataGridTextBoxColumn
@@ -250,7 +250,7 @@ Public Class frmAlertPOSSupplier
         Next
 
         AlertsTableStyle.SelectionBackColor = Color.WhiteSmoke
-        grdAlerts.TableStyles.Remove(dgTableStyleCustomers)
+        grdAlerts.TableStyles.Remove(dgTableStyleGenerated)
         grdAlerts.TableStyles.Add(AlertsTableStyle)
         grdAlerts.ResumeLayout(True)
 
@@ -294,7 +294,7 @@ Public Class frmAlertPOSSupplier
 
         'Construct and set the table style
         grdSupplier.TableStyles.Clear()
-        Dim dgTableStyleCustomers As New DataGridTableStyle
+        Dim dgTableStyleGenerated As New DataGridTableStyle
         Dim AlertsTableStyle As New DataGridTableStyle
 
         With AlertsTableStyle
@@ -314,10 +314,10 @@ Public Class frmAlertPOSSupplier
 
         grdSupplier.SuspendLayout()
         grdSupplier.TableStyles.Clear()
-        grdSupplier.TableStyles.Add(dgTableStyleCustomers)
+        grdSupplier.TableStyles.Add(dgTableStyleGenerated)
         Dim columnCounter As Integer = 1
 
-        For Each dcStyle As DataGridColumnStyle In dgTableStyleCustomers.GridColumnStyles
+        For Each dcStyle As DataGridColumnStyle In dgTableStyleGenerated.GridColumnStyles
             'Construct the textbox grid column style
             Dim DgtxtBoxCol As New DataGridTextBoxColumn_Color()
             Dim dgv As New Windows.Forms.DataGridTextBoxColumn
@@ -419,7 +419,7 @@ Public Class frmAlertPOSSupplier
         Next
 
         AlertsTableStyle.SelectionBackColor = Color.WhiteSmoke
-        grdSupplier.TableStyles.Remove(dgTableStyleCustomers)
+        grdSupplier.TableStyles.Remove(dgTableStyleGenerated)
         grdSupplier.TableStyles.Add(AlertsTableStyle)
         grdSupplier.ResumeLayout(True)
 
@@ -471,7 +471,7 @@ Public Class frmAlertPOSSupplier
 
         'Construct and set the table style
         grdAlertDetails.TableStyles.Clear()
-        Dim dgTableStyleCustomers As New DataGridTableStyle
+        Dim dgTableStyleGenerated As New DataGridTableStyle
         Dim AlertsTableStyle As New DataGridTableStyle
 
         With AlertsTableStyle
@@ -491,10 +491,10 @@ Public Class frmAlertPOSSupplier
 
         grdAlertDetails.SuspendLayout()
         grdAlertDetails.TableStyles.Clear()
-        grdAlertDetails.TableStyles.Add(dgTableStyleCustomers)
+        grdAlertDetails.TableStyles.Add(dgTableStyleGenerated)
         Dim columnCounter As Integer = 1
 
-        For Each dcStyle As DataGridColumnStyle In dgTableStyleCustomers.GridColumnStyles
+        For Each dcStyle As DataGridColumnStyle In dgTableStyleGenerated.GridColumnStyles
             'Construct the textbox grid column style
             Dim DgtxtBoxCol As New DataGridTextBoxColumn_Color()
             Dim dgv As New Windows.Forms.DataGridTextBoxColumn
@@ -677,7 +677,7 @@ Public Class frmAlertPOSSupplier
         Next
 
         AlertsTableStyle.SelectionBackColor = Color.WhiteSmoke
-        grdAlertDetails.TableStyles.Remove(dgTableStyleCustomers)
+        grdAlertDetails.TableStyles.Remove(dgTableStyleGenerated)
         grdAlertDetails.TableStyles.Add(AlertsTableStyle)
         grdAlertDetails.ResumeLayout(True)
 

@@ -95,13 +95,13 @@ Public Class frmAlerts
 
     Sub BindAlertDetailsGrid()
 
-        Dim Str_ As String = ""
+        Dim AlertSN As String = ""
         If Me.grdAlerts.CurrentRowIndex >= 0 Then
-            Str_ = dvAlerts.Item(grdAlerts.CurrentRowIndex).Item("AlertSN").ToString
+            AlertSN = dvAlerts.Item(grdAlerts.CurrentRowIndex).Item("AlertSN").ToString
             ' Click and CurrentCellChanged both call this method, so the second call for the same
             ' alert returns here and the table style is not rebuilt twice.
-            If Me.dvAlertDetails.RowFilter = "AlertID = " + Str_ Then Exit Sub
-            Me.dvAlertDetails.RowFilter = "AlertID = " + Str_
+            If Me.dvAlertDetails.RowFilter = "AlertID = " + AlertSN Then Exit Sub
+            Me.dvAlertDetails.RowFilter = "AlertID = " + AlertSN
         End If
 
         With Me.grdAlertDetails

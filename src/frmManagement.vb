@@ -75,7 +75,7 @@ Public Class frmManagement
         End Select
     End Sub
 
-    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmManagement_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lblConnectionString.Text = cn.Connection.ConnectionString
         lstSystem.Enabled = True
         Dim saveCompanyID As Decimal
@@ -259,7 +259,7 @@ Public Class frmManagement
     ''' user and give False.
     ''' </summary>
     Private Function SaveFileToDB(ByVal aFileName As String, ByVal aTableName As String, ByVal aFieldName As String, ByVal aPKName As String, ByVal aPKValue As String) As Boolean
-        Dim Oq As System.Data.SqlClient.SqlCommand
+        Dim Cmd As System.Data.SqlClient.SqlCommand
         Dim arr() As Byte
         Dim Result As Boolean = False
         Dim sSQL As String
@@ -296,9 +296,9 @@ Public Class frmManagement
                 sSQL = "insert  into " & aTableName & "(" & aFieldName & " , " & aPKName & ") " & "values (@NewNalue, @PKValue)"
             End If
 
-            Oq = cn.NewSqlCommand(sSQL, arr, aPKValue)
+            Cmd = cn.NewSqlCommand(sSQL, arr, aPKValue)
             cn.OpenConnection()
-            Oq.ExecuteNonQuery()
+            Cmd.ExecuteNonQuery()
             cn.CloseConnection()
             Result = True
         Catch objException As System.Data.SqlClient.SqlException
@@ -470,11 +470,11 @@ Public Class frmManagement
     End Sub
 
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
-        Dim z As Object
+        Dim FileCount As Object
         ' Each system may hold at most three stored files. A fourth upload is refused before
         ' anything else is checked.
-        z = cn.ExecuteScaler("select Count(*) from 	___usystemfile where CompanySystemID= " & CInt(lstSystem.SelectedValue))
-        If CInt(z) >= 3 Then
+        FileCount = cn.ExecuteScaler("select Count(*) from 	___usystemfile where CompanySystemID= " & CInt(lstSystem.SelectedValue))
+        If CInt(FileCount) >= 3 Then
             MsgBox("حداكثر تا 3 فايل ميتوان بر روي سرور نگهداري كرد.", vbMsgBoxRight + vbInformation + vbMsgBoxRtlReading, "توجه")
             Return
         End If
@@ -520,14 +520,14 @@ Public Class frmManagement
         If MessageBox.Show("Current SystemFile will be delete! Are you sure?", "Warning", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then
             Return
         End If
-        Dim Oq As System.Data.SqlClient.SqlCommand
+        Dim Cmd As System.Data.SqlClient.SqlCommand
         Dim sSQL As String
         Try
             sSQL = "DELETE FROM ___uSystemFile WHERE SystemFileSN = @SystemFileSN"
-            Oq = cn.NewSqlCommand(sSQL, _
+            Cmd = cn.NewSqlCommand(sSQL, _
                                   CInt(lstSystemFile.SelectedValue))
             cn.OpenConnection()
-            Oq.ExecuteNonQuery()
+            Cmd.ExecuteNonQuery()
             cn.CloseConnection()
         Catch objException As System.Exception
             ShowException(objException, "Delete Failed!")
@@ -599,8 +599,8 @@ Public Class frmManagement
         Try
             ' Process.Start returns once osql is launched, so the script's outcome is not checked
             ' here.
-            Dim DS As System.Diagnostics.ProcessStartInfo = New System.Diagnostics.ProcessStartInfo("osql.exe", "-S " & QuoteArgument(txtserver.Text) & " -U " & QuoteArgument(txtUserName.Text) & " -P " & QuoteArgument(txtPassword.Text) & " -d " & QuoteArgument(txtDatabaseName.Text) & " -i   " & QuoteArgument(txtScript.Text) & "  ")
-            System.Diagnostics.Process.Start(DS)
+            Dim StartInfo As System.Diagnostics.ProcessStartInfo = New System.Diagnostics.ProcessStartInfo("osql.exe", "-S " & QuoteArgument(txtserver.Text) & " -U " & QuoteArgument(txtUserName.Text) & " -P " & QuoteArgument(txtPassword.Text) & " -d " & QuoteArgument(txtDatabaseName.Text) & " -i   " & QuoteArgument(txtScript.Text) & "  ")
+            System.Diagnostics.Process.Start(StartInfo)
 
         Catch ex As Exception
             MessageBox.Show("اشكال در اجراي برنامه" & ex.Message, "خطا", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -823,15 +823,15 @@ Public Class frmcumulative
         Try
 
 
-            Dim printstring As GridEXPrintDocument
-            printstring = New GridEXPrintDocument
+            Dim gridPrintDocument As GridEXPrintDocument
+            gridPrintDocument = New GridEXPrintDocument
 
             Dim PrintPreviewDialog1 As New PrintPreviewDialog
 
             PrintPreviewDialog1.WindowState = FormWindowState.Maximized
 
-            printstring.DefaultPageSettings.Landscape = True
-            printstring.GridEX = grdcumulative
+            gridPrintDocument.DefaultPageSettings.Landscape = True
+            gridPrintDocument.GridEX = grdcumulative
 
             ' Controls(1).Controls(2) and Controls(0) index into the preview dialog's built-in
             ' child controls by position. These lines relabel two of its toolbar items and depend
@@ -843,7 +843,7 @@ Public Class frmcumulative
             PrintPreviewDialog1.Controls(1).Controls(0).Text = "صفحه"
             PrintPreviewDialog1.Controls(1).Controls(0).ForeColor = Color.Blue
 
-            PrintPreviewDialog1.Document = printstring
+            PrintPreviewDialog1.Document = gridPrintDocument
 
             PrintPreviewDialog1.ShowDialog()
         Catch ex As System.Exception
