@@ -49,7 +49,7 @@ Public Class CConnection
         Catch ex As Exception
             Sf.Close()
             SetDefaultCursor()
-            MsgBox("امكان اتصال به سرور ميسر نميباشد." & vbCrLf & ex.Message.ToString, MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا در اتصال به سرور")
+            MsgBox("امكان اتصال به سرور ميسر نميباشد." & vbCrLf & ex.Message, MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا در اتصال به سرور")
         End Try
     End Function
 

@@ -74,7 +74,7 @@ Public Class CEllipseButton
         Dim aText As New StringFormat
         aText.Alignment = StringAlignment.Center
         aText.LineAlignment = StringAlignment.Center
-        Dim rectf As New RectangleF(0, 0, CType(aRectangle.Width, Single), CType(aRectangle.Height, Single))
+        Dim rectf As New RectangleF(0, 0, aRectangle.Width, aRectangle.Height)
 
         ' Pressed caption shifts 2 pixels down and right for a sunken look.
         If pIsDown Then

@@ -75,7 +75,6 @@ Public Class CProfile
         Dim KeyLen As Integer
         Dim Key As String
         Dim Result As String
-        Dim DontDispise As Boolean
 
         Key = aKey & Chr(0)
         ' The API writes into this string, so it is pre-filled to 4096 characters. Only 4095 is
@@ -89,8 +88,6 @@ Public Class CProfile
             ' Chr(0).
             KeyLen = GetPrivateProfileStringKeys(mSection, 0, DefaultString, Result, 4095, IniFile)
         End If
-
-        DontDispise = False
 
         ' KeyLen is the number of characters copied, without the final terminator. Zero means an
         ' empty value, or a missing key with an empty default, and both give "". Values longer

@@ -14,7 +14,7 @@ Public Class ClsGetScripts
         If ScriptDialog.FileName <> String.Empty Then
             For Each File As String In ScriptDialog.FileNames
                 Dim reader As TextReader = New StreamReader(File)
-                ScriptContent &= "/*************" & File.ToString & "*******************/"
+                ScriptContent &= "/*************" & File & "*******************/"
                 ScriptContent &= vbCrLf
                 ScriptContent &= vbCrLf
                 ScriptContent &= reader.ReadToEnd()

@@ -111,11 +111,9 @@ Module Security
     End Function
 
     Public Function DecodeStr(ByVal aStr As String) As String
-        Dim sBit As String
         Dim i As Integer
         Dim sChar As String
         Dim c As Byte
-        Dim sKeyA As String
         Dim aKeyA As Byte
         Dim aBit As Int32
         Dim iCheck As Integer

@@ -914,7 +914,6 @@ Public Class frmAlertPOSSupplier
             ' else on this form.
             For I = 0 To DS.Tables(0).DefaultView.Count - 1
                 For Each MyColumn As DataColumn In DS.Tables(0).Columns
-                    oCol = DS.Tables("AlertDetail").Columns(MyColumn.ColumnName)
                     objXL.Write(DS.Tables("AlertDetail").DefaultView(I).Item(MyColumn.ColumnName).ToString & vbTab)
                 Next
                 objXL.WriteLine()

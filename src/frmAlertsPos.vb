@@ -532,7 +532,6 @@ Public Class frmAlertsPos
             'Write Items
             For i As Integer = 0 To DS.Tables(0).DefaultView.Count - 1
                 For Each C In DS.Tables(0).Columns
-                    C = DS.Tables("AlertDetail").Columns(C.ColumnName)
                     file.Write(DS.Tables("AlertDetail").DefaultView(i).Item(C.ColumnName).ToString _
                      + ControlChars.Tab)
                 Next

@@ -21,7 +21,6 @@ Public Class frmManagement
     Public Sub New()
         MyBase.New()
         InitializeComponent()
-        Dim objinformation As New AssemblyInfo
     End Sub
 
     Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -78,8 +77,6 @@ Public Class frmManagement
     Private Sub frmManagement_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lblConnectionString.Text = cn.Connection.ConnectionString
         lstSystem.Enabled = True
-        Dim saveCompanyID As Decimal
-        saveCompanyID = pCompanyID
         SetWaitCursor()
         btnSave.Enabled = vIsProgrammer
         btnBrowseSystemFile.Enabled = vIsProgrammer
@@ -197,17 +194,13 @@ Public Class frmManagement
     End Sub
 
     Private Function ReadFileToArray(ByVal aFileName As String, ByRef aArray() As Byte) As Boolean
-        Dim Result As Boolean = False
         Dim fs As System.IO.FileStream
-        Dim sName() As String = Split(aFileName, "\")
         Dim sFN As String = aFileName.Trim
 
         ' A blank or whitespace-only path returns False without opening a file or setting aArray.
         If sFN.Length = 0 Then
             Return False
         End If
-
-        Array.Reverse(sName)
 
 
         fs = New System.IO.FileStream(aFileName, IO.FileMode.Open, IO.FileAccess.Read)
@@ -226,7 +219,6 @@ Public Class frmManagement
     End Function
 
     Private Function WriteArrayToFile(ByVal aFileName As String, ByRef aArray() As Byte) As Boolean
-        Dim sName() As String = Split(aFileName, "\")
         Dim sFN As String = aFileName.Trim
         Dim Result As Boolean
         Result = False
@@ -234,8 +226,6 @@ Public Class frmManagement
         If sFN.Length = 0 Then
             Return False
         End If
-
-        Array.Reverse(sName)
 
 
         ' FileMode.Create overwrites an existing file. The stream is closed on success and failure
@@ -582,7 +572,7 @@ Public Class frmManagement
         ' After a cancelled dialog FileName still holds the previous pick, so txtScript keeps that
         ' path.
         If ofdSource.FileName <> String.Empty Then
-            txtScript.Text = ofdSource.FileName.ToString
+            txtScript.Text = ofdSource.FileName
         End If
 
     End Sub

@@ -241,8 +241,6 @@ Public Class frmcumulative
             ' CumulativeFirstInitialize is set True right after this block, so later calls skip
             ' adding these groups.
             If Not CumulativeFirstInitialize Then
-
-                Dim GI As New GroupInterval
                 ' Positions 1 and 2 are company and branch in the load query's column order. A
                 ' different order there changes which columns get grouped.
                 grdcumulative.RootTable.Groups.Add(New GridEXGroup(grdcumulative.RootTable.Columns(1), SortOrder.Ascending))
@@ -897,7 +895,6 @@ Public Class frmcumulative
             ' the grid's grouping or sort.
             For i As Integer = 0 To Ds.Tables(0).DefaultView.Count - 1
                 For Each col As DataColumn In Ds.Tables(0).Columns
-                    column = Ds.Tables("cumulative_SaleFact").Columns(col.ColumnName)
                     ' ToString turns a DBNull value into an empty field.
                     sw.Write(ChrW(8235) & Ds.Tables("cumulative_SaleFact").DefaultView(i)(col.ColumnName).ToString & Chr(9))
                 Next

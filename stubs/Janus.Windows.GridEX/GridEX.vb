@@ -50,10 +50,6 @@ Namespace Janus.Windows.GridEX
         Far
     End Enum
 
-    Public Enum GroupInterval
-        [Default]
-    End Enum
-
     Public Class RowLoadEventArgs
         Inherits EventArgs
         Public ReadOnly Row As DataRowView
