@@ -76,16 +76,16 @@ Public Class CProfile
         Dim Key As String
         Dim Result As String
 
-        Key = aKey & Chr(0)
+        Key = aKey & vbNullChar
         ' The API writes into this string, so it is pre-filled to 4096 characters. Only 4095 is
         ' passed as the size, which leaves one character spare for the terminator.
-        Result = StrDup(4096, Chr(0))
+        Result = StrDup(4096, vbNullChar)
 
         If aKey <> "" Then
             KeyLen = GetPrivateProfileStringByKeyName(mSection, Key, DefaultString, Result, 4095, IniFile)
         Else
             ' With no key name, the API returns every key name in the section, each ended by
-            ' Chr(0).
+            ' vbNullChar.
             KeyLen = GetPrivateProfileStringKeys(mSection, 0, DefaultString, Result, 4095, IniFile)
         End If
 

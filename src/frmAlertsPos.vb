@@ -406,8 +406,7 @@ Public Class frmAlertsPos
     End Sub
 
     Private Sub grdAlertDetails_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles grdAlertDetails.KeyDown
-        ' Key code 80 is Keys.P, so this handles Ctrl+P.
-        If (e.Control And e.KeyCode = 80) Then
+        If (e.Control And e.KeyCode = Keys.P) Then
 
             GoToPrint()
         End If
@@ -415,14 +414,14 @@ Public Class frmAlertsPos
 
     Private Sub frmAlertsPos_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         ' KeyPreview is set on the form, so this handler sees keys typed in any child control.
-        If (e.Control And e.KeyCode = 80) Then
+        If (e.Control And e.KeyCode = Keys.P) Then
 
             GoToPrint()
         End If
     End Sub
 
     Private Sub grdAlerts_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles grdAlerts.KeyDown
-        If (e.Control And e.KeyCode = 80) Then
+        If (e.Control And e.KeyCode = Keys.P) Then
 
             GoToPrint()
         End If

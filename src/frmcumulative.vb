@@ -883,9 +883,9 @@ Public Class frmcumulative
                 If Ds.Tables("cumulative_SaleFact").Columns(column.ColumnName).ExtendedProperties("PrintWidth") Is Nothing OrElse Ds.Tables("cumulative_SaleFact").Columns(column.ColumnName).ExtendedProperties("PrintWidth") > 0 Then
 
                     ' ChrW(8235) is U+202B, right-to-left embedding, and is placed before every
-                    ' field. Chr(9) is the tab delimiter, written after every field including the
+                    ' field. vbTab is the tab delimiter, written after every field including the
                     ' last one.
-                    sw.Write(ChrW(8235) & Ds.Tables("cumulative_SaleFact").Columns(i).Caption & Chr(9))
+                    sw.Write(ChrW(8235) & Ds.Tables("cumulative_SaleFact").Columns(i).Caption & vbTab)
 
                 End If
             Next
@@ -896,7 +896,7 @@ Public Class frmcumulative
             For i As Integer = 0 To Ds.Tables(0).DefaultView.Count - 1
                 For Each col As DataColumn In Ds.Tables(0).Columns
                     ' ToString turns a DBNull value into an empty field.
-                    sw.Write(ChrW(8235) & Ds.Tables("cumulative_SaleFact").DefaultView(i)(col.ColumnName).ToString & Chr(9))
+                    sw.Write(ChrW(8235) & Ds.Tables("cumulative_SaleFact").DefaultView(i)(col.ColumnName).ToString & vbTab)
                 Next
                 sw.WriteLine()
             Next
