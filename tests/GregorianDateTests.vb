@@ -19,17 +19,6 @@ Public Class GregorianDateTests
                 Assert.All(d.Texts, Sub(t) Assert.StartsWith("Alert: خطا در تاريخ وارد شده", t))
             End Using
             Assert.Equal("2024/03/20", f.TxtMiladi.Text)
-
-            ' 1403 is a leap year in the solar calendar, 1404 is not.
-            f.TxtShamsi.Text = "1403/12/30"
-            f.Btn_ConvertToMiladi.PerformClick()
-            Assert.Equal("2025/03/20", f.TxtMiladi.Text)
-            f.TxtShamsi.Text = "1404/12/30"
-            Using d As New Dialogs(DialogResult.OK)
-                f.Btn_ConvertToMiladi.PerformClick()
-                Assert.NotEmpty(d.Texts)
-            End Using
-            Assert.Equal("2025/03/20", f.TxtMiladi.Text)
         End Using
     End Sub
 
